@@ -198,7 +198,7 @@ Public Class Approve
 
     End Sub
     Private Function GetID() As String
-        Dim ActiveID As String = System.Web.HttpContext.Current.Request.LogonUserIdentity?.Name
+        Dim ActiveID As String = System.Web.HttpContext.Current.User.Identity.Name
         'Strip out the domain name portion of ActiveID
         Dim Index As Integer = ActiveID.LastIndexOf("\")
         Return ActiveID.Substring(Index + 1)
@@ -425,7 +425,7 @@ Public Class Approve
             ' Create the full link to the Approve page
             Dim approveUrl As String = $"{rootUrl}/approve?Appv=1&ID={empID}&dv={div}"
             ' Create the SmtpClient object with the mail server settings
-            Dim smtp As New SmtpClient("203.0.113.25")
+            Dim smtp As New SmtpClient(System.Configuration.ConfigurationManager.AppSettings("SmtpHost"))
             smtp.Port = 25
             smtp.EnableSsl = False
 

@@ -16,7 +16,7 @@ Public Class ApproveList
         End If
     End Sub
     Private Function GetID() As String
-        Dim CurrentWinLoginID As String = System.Web.HttpContext.Current.Request.LogonUserIdentity?.Name
+        Dim CurrentWinLoginID As String = System.Web.HttpContext.Current.User.Identity.Name
         Return CurrentWinLoginID.Substring(CurrentWinLoginID.LastIndexOf("\") + 1)
     End Function
     Private Sub BindGridViewStatusAll()

@@ -82,7 +82,7 @@ Public Class Assessment
     End Sub
 
     Private Function GetID() As String
-        Dim currentUser As String = HttpContext.Current.Request.LogonUserIdentity?.Name
+        Dim currentUser As String = HttpContext.Current.User.Identity.Name
         Dim winName As String = currentUser.Substring(currentUser.LastIndexOf("\") + 1)
         Return winName
     End Function

@@ -149,7 +149,7 @@ Public Class Common
     End Sub
 
     Public Shared Function GetHostURL() As String
-        Return "http://intranet.example/RENTEVIA"
+        Return System.Configuration.ConfigurationManager.AppSettings("HostURL")
     End Function
 
     Public Shared Function GetYearByFactory() As String

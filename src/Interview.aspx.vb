@@ -113,7 +113,7 @@ Public Class Interview
 
     Private Function GetID() As String
 
-        Dim Name As String = HttpContext.Current.Request.LogonUserIdentity?.Name
+        Dim Name As String = HttpContext.Current.User.Identity.Name
         Dim id As String = Name.Substring(Name.LastIndexOf("\") + 1)
 
         Return id

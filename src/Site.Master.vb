@@ -28,6 +28,13 @@ Public Class SiteMaster
                 LbPosition.Text = dt.Rows(0)("position").ToString
                 LbScope.Text = "(Permission : " & dt.Rows(0)("description").ToString & ")"
 
+                ' The report pages read the division, permission and level from the query string.
+                Dim query As String = "?dv=" & HttpUtility.UrlEncode(LbDiv.Text) & "&pm=" & LbPermission.Text & "&lv=" & LbLevel.Text
+                nav1.HRef &= query
+                nav2.HRef &= query
+                nav3.HRef &= query
+                nav4.HRef &= query
+
                 Dim s As String = Request.Url.AbsolutePath
 
                 ' Resetting every link first leaves at most one marked active.
@@ -46,7 +53,7 @@ Public Class SiteMaster
                         nav2.Attributes("class") = "nav-link active"
                     Case "/ReportEmp"
                         nav3.Attributes("class") = "nav-link active"
-                    Case "/ReportActivity"
+                    Case "/Report_Activity"
                         nav4.Attributes("class") = "nav-link active"
                     Case "/ApproveList"
                         nav5.Attributes("class") = "nav-link active"
@@ -58,7 +65,7 @@ Public Class SiteMaster
 
     End Sub
     Private Function GetID() As String
-        Dim s As String = HttpContext.Current.Request.LogonUserIdentity?.Name
+        Dim s As String = HttpContext.Current.User.Identity.Name
         Return s.Substring(s.LastIndexOf("\") + 1)
     End Function
 End Class

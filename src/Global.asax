@@ -1,0 +1,1 @@
+<%@ Application Codebehind="Global.asax.vb" Inherits="RenteVia.Global_asax" Language="vb" %>
