@@ -1,4 +1,5 @@
-<%@ Page Title="RenteVia" Language="vb" AutoEventWireup="false" CodeBehind="Interview.aspx.vb" Inherits="RenteVia.Interview" %>
+<%@ Page Title="RenteVia" Language="vb" AutoEventWireup="false" CodeBehind="Interview.aspx.vb" Inherits="RenteVia.Interview" EnableEventValidation="false" %>
+<%-- Mono's event validation refuses a postback in which a radio group has no choice. --%>
 <!DOCTYPE html>
 <html>
 <head runat="server"><title>RenteVia</title>

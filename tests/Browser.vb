@@ -48,6 +48,8 @@ Public Class Browser
         For Each m As Match In Regex.Matches(text, "<select[^>]*name=""([^""]+)""[^>]*>(.*?)</select>", RegexOptions.Singleline)
             Dim selected = Regex.Match(m.Groups(2).Value, "<option[^>]*selected=""selected""[^>]*value=""([^""]*)""")
             Dim first = Regex.Match(m.Groups(2).Value, "<option[^>]*value=""([^""]*)""")
+            ' A list without options posts nothing, as in a browser.
+            If Not first.Success Then Continue For
             _fields(WebUtility.HtmlDecode(m.Groups(1).Value)) = WebUtility.HtmlDecode(If(selected.Success, selected, first).Groups(1).Value)
         Next
         For Each m As Match In Regex.Matches(text, "<textarea[^>]*name=""([^""]+)""[^>]*>(.*?)</textarea>", RegexOptions.Singleline)

@@ -32,7 +32,13 @@ Public Class TdsConnection
                     Case &H12 : Send(&H4, PreloginReply())
                     Case &H10 : Send(&H4, LoginReply())
                     Case &H1 : Send(&H4, Execute(Encoding.Unicode.GetString(message, HeadersLength(message), message.Length - HeadersLength(message)), New Dictionary(Of String, String)))
-                    Case &H3 : Send(&H4, ExecuteRpc(message))
+                    Case &H3
+                        Try
+                            Send(&H4, ExecuteRpc(message))
+                        Catch ex As FormatException
+                            Console.WriteLine(ex.Message & ": " & BitConverter.ToString(message))
+                            Send(&H4, ErrorReply(ex.Message))
+                        End Try
                     Case &H6 : Send(&H4, Done(&H20, 0))
                     Case Else : Send(&H4, ErrorReply("Unsupported TDS message type " & type))
                 End Select
@@ -302,7 +308,7 @@ Friend Class TokenReader
         _p += 1 : Return _b(_p - 1)
     End Function
     Public Function UInt16() As Integer
-        _p += 2 : Return _b(_p - 2) Or (_b(_p - 1) << 8)
+        _p += 2 : Return _b(_p - 2) Or (CInt(_b(_p - 1)) << 8)
     End Function
     Public Sub Skip(n As Integer)
         _p += n
