@@ -4,7 +4,7 @@
 set -uo pipefail
 root=$(cd "$(dirname "$0")/.." && pwd)
 "$root/scripts/start.sh" || exit 1
-dotnet test "$root/tests/RenteVia.Tests.vbproj" -nologo --logger "console;verbosity=normal" 2>&1 | tee "$root/.state/test.log"
+dotnet test "$root/tests/RenteVia.Tests.vbproj" -nologo 2>&1 | tee "$root/.state/test.log"
 status=${PIPESTATUS[0]}
 "$root/scripts/stop.sh"
 summary=$(grep -E "^(Passed|Failed)!" "$root/.state/test.log" | tail -1)

@@ -513,7 +513,7 @@ Public Class Approve
 
     Protected Sub BtnSubmit_Click(sender As Object, e As EventArgs) Handles BtnSubmit.Click
 
-        Dim NewReq As String = ChckNew.Checked
+        Dim NewReq As Boolean = ChckNew.Checked
         Dim EmpID = lbempid.InnerText
         Dim AppYear = LbAppYear.Text
         Dim MyEmpID = LbMyEmp.Text

@@ -46,7 +46,7 @@ Public Class InterviewTests
 
     <Fact>
     Public Sub J6_InterviewIsHiddenAndNotRequiredAtST1()
-        Dim b As New Browser("E007")
+        Dim b As New Browser("E008")
         b.Get("/Interview")
         Assert.DoesNotContain("Num_InterTTL", b.Html)
         b.SetField("Num_NumOfExam", "1")

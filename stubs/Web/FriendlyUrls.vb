@@ -1,5 +1,6 @@
 ' Stand-in for Microsoft.AspNet.FriendlyUrls, which is not served here: only the members that
 ' RouteConfig calls. EnableFriendlyUrls serves /Name from ~/Name.aspx; .aspx URLs are served as they are.
+Imports System.Linq
 Imports System.Web
 Imports System.Web.Compilation
 Imports System.Web.Routing
@@ -27,11 +28,12 @@ Namespace Microsoft.AspNet.FriendlyUrls
         Implements IRouteHandler
 
         Public Function GetHttpHandler(requestContext As RequestContext) As IHttpHandler Implements IRouteHandler.GetHttpHandler
-            Dim path = "~/" & CStr(requestContext.RouteData.Values("name")) & ".aspx"
-            If Not System.IO.File.Exists(requestContext.HttpContext.Server.MapPath(path)) Then
-                Throw New HttpException(404, "Not found")
-            End If
-            Return CType(BuildManager.CreateInstanceFromVirtualPath(path, GetType(Page)), IHttpHandler)
+            ' Names are matched without regard to case, as IIS does on Windows.
+            Dim name = CStr(requestContext.RouteData.Values("name")) & ".aspx"
+            Dim file = System.IO.Directory.GetFiles(HttpRuntime.AppDomainAppPath, "*.aspx").FirstOrDefault(
+                Function(f) String.Equals(System.IO.Path.GetFileName(f), name, StringComparison.OrdinalIgnoreCase))
+            If file Is Nothing Then Throw New HttpException(404, "Not found")
+            Return CType(BuildManager.CreateInstanceFromVirtualPath("~/" & System.IO.Path.GetFileName(file), GetType(Page)), IHttpHandler)
         End Function
     End Class
 End Namespace
