@@ -49,7 +49,7 @@ CREATE TABLE target_all_year (div_id nvarchar(20) NOT NULL, year1 nvarchar(4), y
 CREATE TABLE policy (div_id nvarchar(20) NOT NULL, No int, policy nvarchar(500));
 CREATE TABLE policy_year (div_id nvarchar(20) NOT NULL, year int, policy nvarchar(500));
 CREATE TABLE plan_activities (div_id nvarchar(20) NOT NULL, No int, activity nvarchar(200), month_plan nvarchar(50));
-CREATE TABLE plan_pic (div_id nvarchar(20) NOT NULL, No int, name nvarchar(100), role nvarchar(100));
+CREATE TABLE plan_pic (div_id nvarchar(20) NOT NULL, div nvarchar(20), name nvarchar(100), div1 nvarchar(20), name1 nvarchar(100), position nvarchar(50));
 CREATE TABLE plan_trainer (div_id nvarchar(20) NOT NULL, No int, name nvarchar(100), subject nvarchar(100));
 CREATE TABLE result_course (div_id nvarchar(20) NOT NULL, course_id nvarchar(20), course_name nvarchar(200), trainer nvarchar(100), hours int, Attach nvarchar(100));
 CREATE TABLE result_activity (div_id nvarchar(20) NOT NULL, year int, activity_id nvarchar(20), activity_name nvarchar(200), participants int, Attach nvarchar(100));

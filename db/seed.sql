@@ -21,18 +21,21 @@ INSERT INTO m_subject (subject_id, subject_name, subject_nameEn, step_id, div_id
     (N'S11', N'Safety basics', N'Safety basics', N'ST1', N'DIV1'),
     (N'S31', N'Assembly process', N'Assembly process', N'ST3', N'DIV1'),
     (N'S32', N'Quality tools', N'Quality tools', N'ST3', N'DIV1'),
-    (N'S21', N'Inspection basics', N'Inspection basics', N'ST2', N'DIV2');
+    (N'S21', N'Inspection basics', N'Inspection basics', N'ST2', N'DIV2'),
+    (N'S41', N'Team leading', N'Team leading', N'ST4', N'DIV1');
 INSERT INTO m_subtask (subtask_id, subtask_name, subtask_nameEn, subject_id) VALUES
     (N'T111', N'Protective equipment', N'Protective equipment', N'S11'),
     (N'T311', N'Line set-up', N'Line set-up', N'S31'),
     (N'T321', N'Check sheets', N'Check sheets', N'S32'),
-    (N'T211', N'Gauges', N'Gauges', N'S21');
+    (N'T211', N'Gauges', N'Gauges', N'S21'),
+    (N'T411', N'Coaching', N'Coaching', N'S41');
 INSERT INTO m_question (question_id, subtask_id, description, pdca) VALUES
     (N'Q1111', N'T111', N'Wears protective equipment', N'D'), (N'Q1112', N'T111', N'Reports unsafe acts', N'C'),
     (N'Q3111', N'T311', N'Plans the line set-up', N'P'), (N'Q3112', N'T311', N'Sets up the line', N'D'),
     (N'Q3211', N'T321', N'Fills in check sheets', N'C'), (N'Q3212', N'T321', N'Acts on check sheet results', N'A'),
-    (N'Q2111', N'T211', N'Reads a vernier gauge', N'D'), (N'Q2112', N'T211', N'Calibrates gauges', N'A');
-INSERT INTO m_subject_main (subject_id, job_id, step_id) VALUES (N'S31', N'J01', N'ST3'), (N'S21', N'J21', N'ST2');
+    (N'Q2111', N'T211', N'Reads a vernier gauge', N'D'), (N'Q2112', N'T211', N'Calibrates gauges', N'A'),
+    (N'Q4111', N'T411', N'Plans the team training', N'P'), (N'Q4112', N'T411', N'Coaches on the line', N'D');
+INSERT INTO m_subject_main (subject_id, job_id, step_id) VALUES (N'S31', N'J01', N'ST3'), (N'S21', N'J21', N'ST2'), (N'S41', N'J01', N'ST4');
 INSERT INTO m_spacial_ability (special_id, special_name, special_nameEn) VALUES (N'SP1', N'Forklift', N'Forklift'), (N'SP2', N'First aid', N'First aid'), (N'SP3', N'Welding', N'Welding');
 INSERT INTO m_interview (Interview_ID, Subject, Group_topic, No, Assessment_topic, step_id) VALUES
     (N'I11', N'Safety', N'Knowledge', 1, N'Explains the safety rules', N'ST1'),
@@ -61,3 +64,39 @@ INSERT INTO emp_register (emp_ID, job_id, step_id, div_id) VALUES
     (N'E001', N'J01', N'ST3', N'DIV1'), (N'E002', N'J01', N'ST4', N'DIV1'), (N'E003', N'J02', N'ST5', N'DIV1'), (N'E004', N'J02', N'ST6', N'DIV1'),
     (N'E005', N'J02', N'ST6', N'DIV1'), (N'E006', N'J02', N'ST6', N'DIV1'), (N'E007', N'J01', N'ST1', N'DIV1'), (N'E008', N'J01', N'ST1', N'DIV1'),
     (N'E010', N'J21', N'ST2', N'DIV2'), (N'E011', N'J21', N'ST4', N'DIV2'), (N'E012', N'J21', N'ST5', N'DIV2');
+
+-- Policies, targets and plans for the reports.
+INSERT INTO target_all (div_id, dept_id, category, job_id, step_id, description, year1A, year1B, year1C, year1D, year2A, year2B, year2C, year2D,
+    year3A, year3B, year3C, year3D, year4A, year4B, year4C, year4D) VALUES
+    (N'DIV1', N'Production', 1, NULL, NULL, N'Division target', 2, 3, 3, 2, 3, 3, 3, 1, 4, 3, 2, 1, 5, 3, 2, 0),
+    (N'DIV1', N'Production', 2, N'J01', N'ST3', N'Assembly operators', 1, 2, 1, 1, 1, 2, 1, 0, 2, 1, 1, 0, 2, 2, 0, 0),
+    (N'DIV1', N'Management', 2, N'J02', N'ST6', N'Managers', 1, 1, 0, 0, 2, 0, 0, 0, 2, 0, 0, 0, 2, 0, 0, 0),
+    (N'DIV2', N'Quality', 1, NULL, NULL, N'Division target', 1, 2, 1, 0, 2, 1, 1, 0, 2, 2, 0, 0, 3, 1, 0, 0);
+INSERT INTO target_all_year (div_id, year1, year2, year3, year4) VALUES (N'DIV1', N'2025', N'2026', N'2027', N'2028'), (N'DIV2', N'2025', N'2026', N'2027', N'2028');
+INSERT INTO policy (div_id, No, policy) VALUES (N'DIV1', 1, N'Every operator reaches grade B within two years'), (N'DIV1', 2, N'Each line has a certified trainer');
+INSERT INTO policy_year (div_id, year, policy) VALUES (N'ALL', 2026, N'Close the skill gaps found in the assessment');
+INSERT INTO plan_activities (div_id, No, activity, month_plan) VALUES (N'ALL', 1, N'Self-assessment', N'October'), (N'ALL', 2, N'Objective test and interview', N'November');
+INSERT INTO plan_pic (div_id, div, name, div1, name1, position) VALUES (N'ALL', N'DIV1', N'Thana Srisuk', N'DIV2', N'Kamol Jaiyen', N'Leader'),
+    (N'ALL', N'DIV1', N'Prapa Saengdee', N'DIV2', N'Suda Ngamta', N'Sub-Leader');
+INSERT INTO plan_trainer (div_id, No, name, subject) VALUES (N'ALL', 1, N'Wichai Mankong', N'Assembly process');
+INSERT INTO result_course (div_id, course_id, course_name, trainer, hours, Attach) VALUES
+    (N'DIV1', N'C01', N'Safety for new operators', N'Wichai Mankong', 6, N'C01'), (N'DIV1', N'C02', N'Quality tools', N'Prapa Saengdee', 12, N'C02');
+INSERT INTO result_activity (div_id, year, activity_id, activity_name, participants, Attach) VALUES
+    (N'DIV1', 2025, N'7', N'Kaizen contest', 25, N'7'), (N'DIV1', 2024, N'3', N'Safety week', 40, N'3');
+
+-- Earlier years' results of two employees, for the reports.
+INSERT INTO emp_assessment (emp_id, question_id, result, p_method_id, year, div_id, time) VALUES
+    (N'E002', N'Q4111', 1, N'P1', 2025, N'DIV1', '2025-11-10 09:00:00'),
+    (N'E002', N'Q4112', 1, N'P2', 2025, N'DIV1', '2025-11-10 09:00:00');
+INSERT INTO emp_grade (div_id, emp_ID, step_id, job_id, year, score_general, score_main, grade, updated, grade_nextyear, trainer_rec, supervisor_rec,
+    committee_rec, certifier, approver, committee) VALUES
+    (N'DIV1', N'E002', N'ST4', N'J01', 2024, 50, 50, N'C', '2024-11-20 10:00:00', N'B', N'Keep practising', N'Good', N'Agreed', N'Wichai Mankong', N'Thana Srisuk', N'Arun Thongdee'),
+    (N'DIV1', N'E002', N'ST4', N'J01', 2025, 100, 100, N'A', '2025-11-20 10:00:00', N'A+', N'Ready to coach', N'Very good', N'Agreed', N'Wichai Mankong', N'Thana Srisuk', N'Arun Thongdee'),
+    (N'DIV1', N'E003', N'ST5', N'J02', 2025, 70, 0, N'B', '2025-11-21 10:00:00', N'A', N'Good', N'Good', N'Agreed', N'Prapa Saengdee', N'Thana Srisuk', N'Arun Thongdee');
+INSERT INTO emp_examination (emp_ID, year, NumberOfExams, score, Percent_objectiveTest, objectiveTest, TTL_interview, Percent_interview, interview, div_id, job_id, step_id, updated) VALUES
+    (N'E002', 2025, 2, 48, 96, 1, 18, 90, 1, N'DIV1', N'J01', N'ST4', '2025-11-25 10:00:00');
+INSERT INTO emp_plan_nextyear_list (div_id, emp_ID, f_method_id, weight_ratio, year) VALUES (N'DIV1', N'E002', N'F1', 10, 2025), (N'DIV1', N'E002', N'F2', 4, 2025);
+INSERT INTO emp_special_ability (emp_ID, special_id) VALUES (N'E002', N'SP3');
+INSERT INTO emp_longterm (No, emp_ID, year, step, grade, Qualification, position) VALUES
+    (1, N'E002', 2026, N'ST4', N'A', N'Bachelor', N'GL'), (2, N'E002', 2027, N'ST5', N'B', N'Bachelor', N'TL'), (3, N'E002', 2028, N'ST5', N'A', N'Bachelor', N'TL'),
+    (4, N'E002', 2029, N'ST6', N'B', N'Bachelor', N'CS'), (5, N'E002', 2030, N'ST6', N'A', N'Bachelor', N'CS');

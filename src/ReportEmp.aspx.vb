@@ -96,7 +96,7 @@ Public Class ReportEmp
                 End If
                 dt = New Db().GetDatable(New Data().StrGetEmp(div, emp_id))
                 dt1 = New Db().GetDatable(New Data().StrRptPersonalGrade(div, emp_id))
-                dt2 = New Db().GetDatable(New Data().StrQuestion(emp_id, step_id, step_id, div))
+                dt2 = New Db().GetDatable(New Data().StrQuestion(emp_id, step_id, job_id, div))
                 dt2.Columns.Add("checkbox", GetType(Boolean))
                 For i As Integer = 0 To dt2.Rows.Count - 1
                     dt2.Rows(i)("checkbox") = radPass.Checked
