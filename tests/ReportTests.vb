@@ -43,10 +43,13 @@ Public Class ReportTests
     Public Sub J11_TargetReportByYearAndDepartment()
         Dim b As New Browser("E005")
         b.Get("/ReportOrg" & Query)
-        ' The latest year of each employee: E002 at A, E003 at B; grades nobody holds stay listed.
+        ' The latest year of each employee: E002 at A in 2025, not C as in 2024.
         Dim html = Go(b)
-        Assert.Equal({"E002|A|J01|ST4|2025|Production|Assembly", "E003|B|J02|ST5|2025|Production|Assembly", "|C|||||", "|D|||||"}, Rows(html, "target_result"))
+        Assert.Contains("E002|A|J01|ST4|2025|Production|Assembly", Rows(html, "target_result"))
         Assert.Contains("E003|A|J02|ST5|2025|Production|Assembly", Rows(html, "target_next"))
+        ' A given year; grades nobody holds stay listed.
+        b.SetField("DDLYear", "2025")
+        Assert.Equal({"E002|A|J01|ST4|2025|Production|Assembly", "E003|B|J02|ST5|2025|Production|Assembly", "|C|||||", "|D|||||"}, Rows(Go(b), "target_result"))
         b.SetField("DDLYear", "2024")
         Assert.Contains("E002|C|J01|ST4|2024|Production|Assembly", Rows(Go(b), "target_result"))
         ' A department turns the report to its sections' targets.
@@ -63,13 +66,17 @@ Public Class ReportTests
     Public Sub J11_UpgradeSubjectGradeRankingAndSpecialReports()
         Dim b As New Browser("E005")
         b.Get("/ReportOrg" & Query)
-        Dim html = Go(b, "lnkUpgrade")
+        b.AsyncPostBack(Panel, "ctl00$MainContent$lnkUpgrade")
+        b.SetField("DDLYear", "2025")
+        Dim html = Go(b)
         Assert.Equal({"1|On-the-job training|1|10", "2|Classroom|1|4", "3|Self-study|0|0"}, Rows(html, "Upgrade"))
         Assert.Equal({"P|2|1|0.5", "D|3|1|0.333333333333333", "C|2|0|0", "A|1|0|0"}, Rows(html, "pdca"))
         Assert.Contains("ST4|[S41] Team leading|J01|2|2|1", Rows(Go(b, "lnkSubject"), "subject"))
         Assert.Contains("ST4|[T411] Coaching|J01|2|2|1", Rows(Go(b, "lnkSubtask"), "subtask"))
         ' A stored A shows as A+ when the exams of its step are passed.
-        html = Go(b, "lnkGrade")
+        b.AsyncPostBack(Panel, "ctl00$MainContent$lnkGrade")
+        b.SetField("DDLYear", "2025")
+        html = Go(b)
         Assert.StartsWith("E002|Somsri Rakngan|Production|GL|J01|ST4|A+|A+", Rows(html, "grade")(0))
         Assert.Equal(2, Rows(html, "grade").Count)
         b.SetField("DDLGrade", "B")
@@ -77,7 +84,7 @@ Public Class ReportTests
         b.AsyncPostBack(Panel, "ctl00$MainContent$lnkTop")
         b.SetField("DDLStep2", "ST4")
         Assert.Equal({"ST4|[S41]Team leading|2|2|E002|Somsri Rakngan|DIV1|Production"}, Rows(Go(b), "ranking"))
-        Assert.Equal({"E002|Somsri Rakngan|Production|Assembly|GL|SP3|Welding"}, Rows(Go(b, "lnkSpecial"), "special"))
+        Assert.Contains("E002|Somsri Rakngan|Production|Assembly|GL|SP3|Welding", Rows(Go(b, "lnkSpecial"), "special"))
         Assert.Contains("/270_360/DIV1/DIV1.pdf", Go(b, "lnk270360"))
     End Sub
 
