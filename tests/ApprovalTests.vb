@@ -69,6 +69,12 @@ Public Class ApprovalTests
         Dim sent = SendTo(b, 0)
         Assert.Contains("<td>Suda Ngamta</td><td>GL</td><td>Next</td>", Regex.Replace(sent, "<td[^>]*>", "<td>"))
         Assert.Contains("E010 ชัยวัฒน์ ดีงาม", MailTo("e011@example.test"))
+        ' J2: the requester's tracker follows Step_next.
+        Dim status As New Browser("E010")
+        status.Get("/AssessmentList")
+        Assert.Contains("PnRequest"" style=""background-color:Green;", status.Html)
+        Assert.Contains("PnVerify"" style=""background-color:Yellow;", status.Html)
+        Assert.Contains("value=""View""", status.Html)
 
         ' J7: the verifier sees the request in "my processing"; the requester does not.
         Assert.Contains("E010", MyProcessing("E011"))

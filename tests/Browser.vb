@@ -109,23 +109,6 @@ Public Class Browser
         Return value
     End Function
 
-    ''' <summary>A full postback raised by the control named target (a button's name, or a __doPostBack target).</summary>
-    Public Function PostBack(target As String, Optional argument As String = "", Optional isButton As Boolean = False) As String
-        Dim form = New Dictionary(Of String, String)(_fields)
-        If isButton Then
-            form(target) = "x"
-            form("__EVENTTARGET") = ""
-        Else
-            form("__EVENTTARGET") = target
-        End If
-        form("__EVENTARGUMENT") = argument
-        Dim response = _client.PostAsync(Url, New FormUrlEncodedContent(form)).Result
-        Url = response.RequestMessage.RequestUri.ToString()
-        Html = response.Content.ReadAsStringAsync().Result
-        ReadFields(Html)
-        Return Html
-    End Function
-
     ''' <summary>A partial (UpdatePanel) postback; returns the delta response and keeps its hidden fields.</summary>
     Public Function AsyncPostBack(panel As String, target As String, Optional argument As String = "", Optional isButton As Boolean = False) As String
         Dim form = New Dictionary(Of String, String)(_fields)

@@ -15,6 +15,8 @@ Public Class SiteTests
         Assert.Equal("1", b.Text("LbPermission"))
         Assert.Equal("10", b.Text("LbLevel"))
         Assert.Contains("href=""Policy?dv=DIV1&amp;pm=1&amp;lv=10""", b.Html)
+        b.Get("/")
+        Assert.Equal("Somchai Jaidee", b.Text("LbName"))
     End Sub
 
     <Fact>

@@ -32,18 +32,13 @@ Public Class TdsConnection
                     Case &H12 : Send(&H4, PreloginReply())
                     Case &H10 : Send(&H4, LoginReply())
                     Case &H1 : Send(&H4, Execute(Encoding.Unicode.GetString(message, HeadersLength(message), message.Length - HeadersLength(message)), New Dictionary(Of String, String)))
-                    Case &H3
-                        Try
-                            Send(&H4, ExecuteRpc(message))
-                        Catch ex As FormatException
-                            Console.WriteLine(ex.Message & ": " & BitConverter.ToString(message))
-                            Send(&H4, ErrorReply(ex.Message))
-                        End Try
+                    Case &H3 : Send(&H4, ExecuteRpc(message))
                     Case &H6 : Send(&H4, Done(&H20, 0))
                     Case Else : Send(&H4, ErrorReply("Unsupported TDS message type " & type))
                 End Select
             Loop
-        Catch ex As IOException
+        Catch ex As Exception
+            Console.WriteLine("connection closed: " & ex.Message)
         Finally
             _pg.Dispose()
             _client.Dispose()
@@ -138,16 +133,20 @@ Public Class TdsConnection
 
     ''' <summary>An RPC to sp_executesql: the statement, the declarations, then each value.</summary>
     Private Function ExecuteRpc(message As Byte()) As Byte()
-        Dim r As New TokenReader(message, HeadersLength(message))
-        Dim nameLength = r.UInt16()
-        If nameLength = &HFFFF Then r.UInt16() Else r.Skip(nameLength * 2)
-        r.UInt16()
         Dim values As New List(Of KeyValuePair(Of String, String))
-        While Not r.AtEnd
-            Dim name = r.BVarChar()
-            r.Byte1()
-            values.Add(New KeyValuePair(Of String, String)(name, r.Value()))
-        End While
+        Try
+            Dim r As New TokenReader(message, HeadersLength(message))
+            Dim nameLength = r.UInt16()
+            If nameLength = &HFFFF Then r.UInt16() Else r.Skip(nameLength * 2)
+            r.UInt16()
+            While Not r.AtEnd
+                Dim name = r.BVarChar()
+                r.Byte1()
+                values.Add(New KeyValuePair(Of String, String)(name, r.Value()))
+            End While
+        Catch ex As FormatException
+            Return ErrorReply(ex.Message)
+        End Try
         Dim parameters As New Dictionary(Of String, String)
         For k = 2 To values.Count - 1
             parameters(values(k).Key) = values(k).Value
@@ -169,7 +168,8 @@ Public Class TdsConnection
                 If k < results.Count - 1 Then bytes(bytes.Length - 12) = CByte(bytes(bytes.Length - 12) Or 1)
                 w.Bytes(bytes)
             Next
-        Catch ex As Exception When TypeOf ex Is NpgsqlException OrElse TypeOf ex Is FormatException OrElse TypeOf ex Is InvalidOperationException
+        Catch ex As Exception
+            ' The statement's error goes back to the client; the connection stays usable.
             w.Bytes(ErrorReply(ex.Message))
         End Try
         Return w.ToArray()

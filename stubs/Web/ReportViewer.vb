@@ -34,17 +34,13 @@ Namespace Microsoft.Reporting.WebForms
         Public Property Value As DataTable
     End Class
 
-    Public Class ReportDataSourceCollection
-        Inherits List(Of ReportDataSource)
-    End Class
-
     Public Class LocalReport
         Private _path As String
         Private _definition As XElement
         Friend ReadOnly Parameters As New Dictionary(Of String, String)
 
         Public Property EnableExternalImages As Boolean
-        Public ReadOnly Property DataSources As New ReportDataSourceCollection
+        Public ReadOnly Property DataSources As New List(Of ReportDataSource)
 
         Public Property ReportPath As String
             Get
