@@ -3,21 +3,13 @@ Imports System.Text.RegularExpressions
 Imports Xunit
 
 Public Class ApprovalTests
-    Private Shared Function Alert(html As String) As String
-        Dim m = Regex.Match(html, "alert\('([^']*)'\)")
-        Return If(m.Success, m.Groups(1).Value, Nothing)
-    End Function
-
     ''' <summary>Saves a self-assessment for the user through the Assessment page, as J5 does.</summary>
     Private Shared Sub SaveAssessment(user As String)
         Dim b As New Browser(user)
         b.Get("/Assessment")
-        b.SetField("GvEva$ctl02$DDLReason", "P1")
-        b.AsyncPostBack("UpdatePanel4", "GvEva$ctl02$DDLReason")
-        For Each box In {"Txt_GeneralRec", "Txt_RecordManeger", "Txt_RecordCommittee", "Txt_Certifier", "Txt_Approver", "Txt_Committee"}
-            b.SetField(box, "x")
-        Next
-        Assert.Equal("บันทึกข้อมูลเรียบร้อย", Alert(b.AsyncPostBack("UpdatePanel7", "BtnSave", isButton:=True)))
+        AssessmentTests.ChooseMethod(b, 0, "P1")
+        AssessmentTests.FillRecords(b)
+        Assert.Equal("บันทึกข้อมูลเรียบร้อย", Browser.Alert(b.AsyncPostBack("UpdatePanel7", "BtnSave", isButton:=True)))
     End Sub
 
     Private Const Panel As String = "ctl00$MainContent$UpdatePanel0"
@@ -65,7 +57,7 @@ Public Class ApprovalTests
         Assert.Contains("<td>Request</td>", b.Html)
         ' J9: adding the same approver twice alerts.
         b.AsyncPostBack(Panel, "ctl00$MainContent$GVEmp", "Add$0")
-        Assert.Equal("already exists!", Alert(b.AsyncPostBack(Panel, "ctl00$MainContent$GVEmp", "Add$0")))
+        Assert.Equal("already exists!", Browser.Alert(b.AsyncPostBack(Panel, "ctl00$MainContent$GVEmp", "Add$0")))
         Dim sent = SendTo(b, 0)
         Assert.Contains("<td>Suda Ngamta</td><td>GL</td><td>Next</td>", Regex.Replace(sent, "<td[^>]*>", "<td>"))
         Assert.Contains("E010 ชัยวัฒน์ ดีงาม", MailTo("e011@example.test"))
@@ -123,7 +115,7 @@ Public Class ApprovalTests
 
         ' View on the stale row alerts and rebinds instead of opening.
         Dim stale = list.AsyncPostBack("ctl00$MainContent$UpdatePanel5", "ctl00$MainContent$GridViewStatus$ctl02$LnkView")
-        Assert.Equal("ข้อมูลมีการเปลี่ยนแปลงไปแล้ว ข้อมูลจะทำการ Refresh", Alert(stale))
+        Assert.Equal("ข้อมูลมีการเปลี่ยนแปลงไปแล้ว ข้อมูลจะทำการ Refresh", Browser.Alert(stale))
         Assert.DoesNotContain("window.open", stale)
 
         ' "All" with a stage filter, for a manager of the division.

@@ -1,16 +1,10 @@
-Imports System.Text.RegularExpressions
 Imports Xunit
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 Public Class AssessmentTests
-    Private Shared Function Alert(html As String) As String
-        Dim m = Regex.Match(html, "alert\('([^']*)'\)")
-        Return If(m.Success, m.Groups(1).Value, Nothing)
-    End Function
-
     ''' <summary>Chooses a method for the question on grid row n (0-based) with a delta postback.</summary>
-    Private Shared Function ChooseMethod(b As Browser, row As Integer, method As String) As String
+    Friend Shared Function ChooseMethod(b As Browser, row As Integer, method As String) As String
         Dim name = b.FieldName("GvEva$ctl" & (row + 2).ToString("00") & "$DDLReason")
         b.SetField(name, method)
         Return b.AsyncPostBack("UpdatePanel4", name)
@@ -86,19 +80,19 @@ Public Class AssessmentTests
         Assert.Contains("<td>SP1 Forklift</td>", delta)
         b.SetField("DDLSpecial", "SP1")
         delta = b.AsyncPostBack("UpdatePanel2", "BtnAddRowSpecial")
-        Assert.Equal("already exists!", Alert(delta))
+        Assert.Equal("already exists!", Browser.Alert(delta))
         b.SetField("DDLSpecial", "--Select--")
         delta = b.AsyncPostBack("UpdatePanel2", "BtnAddRowSpecial")
-        Assert.Equal("Please select a special ability.", Alert(delta))
+        Assert.Equal("Please select a special ability.", Browser.Alert(delta))
         delta = b.AsyncPostBack("UpdatePanel2", "GvSpecial", "Delete$0")
         Assert.DoesNotContain("<td>SP1 Forklift</td>", delta)
     End Sub
 
     Private Shared Function Save(b As Browser) As String
-        Return Alert(b.AsyncPostBack("UpdatePanel7", "BtnSave", isButton:=True))
+        Return Browser.Alert(b.AsyncPostBack("UpdatePanel7", "BtnSave", isButton:=True))
     End Function
 
-    Private Shared Sub FillRecords(b As Browser)
+    Friend Shared Sub FillRecords(b As Browser)
         For Each box In {"Txt_GeneralRec", "Txt_RecordManeger", "Txt_RecordCommittee", "Txt_Certifier", "Txt_Approver", "Txt_Committee"}
             b.SetField(box, box & " text")
         Next

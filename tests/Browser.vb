@@ -155,6 +155,12 @@ Public Class Browser
         Return delta
     End Function
 
+    ''' <summary>The message of the first alert a response script raises, or Nothing.</summary>
+    Public Shared Function Alert(html As String) As String
+        Dim m = Regex.Match(html, "alert\('([^']*)'\)")
+        Return If(m.Success, m.Groups(1).Value, Nothing)
+    End Function
+
     ''' <summary>The text of the element with the given id ending, tags stripped.</summary>
     Public Function Text(id As String) As String
         Dim m = Regex.Match(Html, "<(\w+)[^>]*id=""[^""]*" & id & """[^>]*>(.*?)</\1>", RegexOptions.Singleline)

@@ -1,10 +1,8 @@
-Imports System.Text.RegularExpressions
 Imports Xunit
 
 Public Class InterviewTests
     Private Shared Function Save(b As Browser) As String
-        Dim m = Regex.Match(b.AsyncPostBack("UpdatePanel7", "BtnSave", isButton:=True), "alert\('([^']*)'\)")
-        Return If(m.Success, m.Groups(1).Value, Nothing)
+        Return Browser.Alert(b.AsyncPostBack("UpdatePanel7", "BtnSave", isButton:=True))
     End Function
 
     <Fact>
