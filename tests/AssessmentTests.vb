@@ -37,6 +37,11 @@ Public Class AssessmentTests
         Assert.Matches("<td>Q3211 Fills in check sheets</td>", b.Html)
         Assert.Equal("Total = 0/4 : 0%(D) Main = 0/2 : 0%(D)", b.Text("TsCriGade"))
         Assert.Equal(CStr(Date.Now.Year), b.Field("Txt_Year1"))
+        ' J4: the search filters the grid.
+        b.SetField("TxtSearch", "S32")
+        Assert.Contains("id=""lbFilter"">2/4<", b.AsyncPostBack("UpdatePanel4", "BtnSearch"))
+        ' J5: "send for approval" goes to the Approve page.
+        Assert.Contains("pageRedirect||http://127.0.0.1:8080/Approve|", b.AsyncPostBack("UpdatePanel7", "BtnSendApprove", isButton:=True))
     End Sub
 
     <Fact>
@@ -54,6 +59,10 @@ Public Class AssessmentTests
         ' Reset takes the method off again.
         delta = b.AsyncPostBack("UpdatePanel4", "GvEva$ctl03$LnkReset")
         Assert.Contains("Total = 1/2 : 50%(C)", b.Html)
+        ' Changing the step lists that step's questions.
+        b.SetField("DDLStep", "ST3")
+        b.AsyncPostBack("UpdatePanel5", "DDLStep")
+        Assert.Equal("4", b.Text("lbTTL"))
     End Sub
 
     <Fact>

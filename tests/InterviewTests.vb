@@ -36,6 +36,7 @@ Public Class InterviewTests
         Assert.Equal("RadInterNoPass", b.Field("Interview"))
         Assert.Equal("7.5", b.Field("GvInterview$ctl02$txtScore"))
         Assert.Equal("", b.Field("GvInterview$ctl03$txtScore"))
+        Assert.Contains("(2)%20Attachment/pdf/E001.pdf", b.AsyncPostBack("UpdatePanel1", "BtnAttachInterview"))
 
         ' J2: the objective test stamp shows on the status page.
         b.Get("/AssessmentList")
