@@ -9,7 +9,6 @@ Imports System.Web.UI
 Namespace Microsoft.AspNet.FriendlyUrls
     Public Enum RedirectMode
         Off = 0
-        Permanent = 301
     End Enum
 
     Public Class FriendlyUrlSettings

@@ -13,7 +13,6 @@ Imports System.Xml.Linq
 Namespace Microsoft.Reporting.WebForms
     Public Enum ProcessingMode
         Local = 0
-        Remote = 1
     End Enum
 
     Public Class ReportParameter
