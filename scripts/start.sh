@@ -28,7 +28,7 @@ mkdir -p "$state/pg"
 chown postgres "$state/pg"
 runuser -u postgres -- "$pgbin/initdb" -D "$state/pg/data" -A trust -E UTF8 >/dev/null
 runuser -u postgres -- "$pgbin/pg_ctl" -D "$state/pg/data" -l "$state/pg/log" -w \
-  -o "-c listen_addresses=127.0.0.1 -c port=5433 -c unix_socket_directories=$state/pg" start >/dev/null
+  -o "-c listen_addresses=127.0.0.1 -c port=5433 -c max_connections=300 -c unix_socket_directories=$state/pg" start >/dev/null
 psql="psql -h 127.0.0.1 -p 5433 -U postgres -v ON_ERROR_STOP=1 -q"
 $psql -c "CREATE DATABASE rentevia"
 $psql -d rentevia -c "CREATE SCHEMA dbo; ALTER DATABASE rentevia SET search_path = dbo;

@@ -166,6 +166,15 @@ Public Class AssessmentTests
         Assert.Equal("P3", b.Field("GvEva$ctl02$DDLReason"))
         Assert.Equal("", b.Field("GvEva$ctl05$DDLReason"))
 
+        ' A method chosen and reset before it was ever saved is skipped; the other reset row is deleted.
+        ChooseMethod(b, 3, "P1")
+        b.AsyncPostBack("UpdatePanel4", "GvEva$ctl05$LnkReset")
+        b.AsyncPostBack("UpdatePanel4", "GvEva$ctl04$LnkReset")
+        Assert.Equal("บันทึกข้อมูลเรียบร้อย", Save(b))
+        b.Get("/Assessment")
+        Assert.Equal("2", b.Text("lbTestOK"))
+        Assert.Equal("", b.Field("GvEva$ctl04$DDLReason"))
+
         ' J2: the status page now shows the assessment stamp.
         b.Get("/AssessmentList")
         Assert.Matches("LbUpdate1"" style=""color:Black;"">" & Date.Now.ToString("yyyy-MM-dd"), b.Html)

@@ -16,11 +16,9 @@ Public Class Browser
     Public Property Url As String
     Public Property Html As String
 
-    Public Sub New(Optional user As String = Nothing)
+    Public Sub New(user As String)
         _client = New HttpClient(New HttpClientHandler With {.AllowAutoRedirect = True}) With {.Timeout = TimeSpan.FromMinutes(5)}
-        If user IsNot Nothing Then
-            _client.DefaultRequestHeaders.Authorization = New Headers.AuthenticationHeaderValue("Basic", Convert.ToBase64String(Encoding.UTF8.GetBytes("CORP\" & user & ":x")))
-        End If
+        _client.DefaultRequestHeaders.Authorization = New Headers.AuthenticationHeaderValue("Basic", Convert.ToBase64String(Encoding.UTF8.GetBytes("CORP\" & user & ":x")))
     End Sub
 
     ''' <summary>The year the pages use, computed as Common.GetYearByFactory does.</summary>

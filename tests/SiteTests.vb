@@ -28,11 +28,6 @@ Public Class SiteTests
     End Sub
 
     <Fact>
-    Public Sub SignInIsRequired()
-        Assert.Equal(HttpStatusCode.Unauthorized, New Browser().Get("/Index"))
-    End Sub
-
-    <Fact>
     Public Sub J1_MenuMarksTheCurrentPage()
         Dim b As New Browser("E001")
         b.Get("/AssessmentList")

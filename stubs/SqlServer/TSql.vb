@@ -179,8 +179,9 @@ Public Module TSql
         Return statement
     End Function
 
-    ''' <summary>Writes one statement's tokens as PostgreSQL SQL.</summary>
-    Public Function ToPostgres(tokens As List(Of Token)) As String
+    ''' <summary>Writes one statement's tokens as PostgreSQL SQL. numeric holds, for each table and view, its
+    ''' numeric columns (lower case); without it an empty string literal is left as it is.</summary>
+    Public Function ToPostgres(tokens As List(Of Token), Optional numeric As Dictionary(Of String, HashSet(Of String)) = Nothing) As String
         Dim src = tokens.FindAll(Function(t) t.Kind <> TokenKind.Space)
         Dim sb As New StringBuilder
         Dim k = 0
@@ -199,10 +200,13 @@ Public Module TSql
                     If depth = 1 AndAlso src(j).Value = "," AndAlso comma < 0 Then comma = j
                     If depth = 0 Then close = j : Exit For
                 Next
-                Dim typeText = ToPostgres(src.GetRange(k + 2, comma - k - 2))
-                Dim expr = ToPostgres(src.GetRange(comma + 1, close - comma - 1))
+                Dim typeText = ToPostgres(src.GetRange(k + 2, comma - k - 2), numeric)
+                Dim expr = ToPostgres(src.GetRange(comma + 1, close - comma - 1), numeric)
                 text = "CAST(" & expr & " AS " & typeText & ")"
                 k = close
+            ElseIf text = "''" AndAlso numeric IsNot Nothing AndAlso ComparedWithNumber(src, k, numeric) Then
+                ' SQL Server converts '' to 0 where it is compared with a number column.
+                text = "0"
             ElseIf u = "ISNULL" Then
                 text = "COALESCE"
             ElseIf u = "LIKE" Then
@@ -227,5 +231,31 @@ Public Module TSql
             k += 1
         End While
         Return sb.ToString()
+    End Function
+
+    Private ReadOnly Comparisons As New HashSet(Of String) From {"=", "<>", "!=", "<", ">", "<=", ">="}
+
+    ''' <summary>Whether the literal at src(k) is compared with a column that is numeric in a table the statement names.</summary>
+    Private Function ComparedWithNumber(src As List(Of Token), k As Integer, numeric As Dictionary(Of String, HashSet(Of String))) As Boolean
+        Dim col As Integer
+        If k >= 2 AndAlso Comparisons.Contains(src(k - 1).Value) Then
+            col = k - 2
+        ElseIf k + 2 < src.Count AndAlso Comparisons.Contains(src(k + 1).Value) Then
+            col = If(k + 4 < src.Count AndAlso src(k + 3).Value = ".", k + 4, k + 2)
+        Else
+            Return False
+        End If
+        If src(col).Kind <> TokenKind.Word Then Return False
+        Dim column = src(col).Value.ToLowerInvariant()
+        Dim qualifier = If(col >= 2 AndAlso src(col - 1).Value = ".", src(col - 2).Value.ToLowerInvariant(), Nothing)
+        For j = 0 To src.Count - 1
+            Dim table = src(j).Value.ToLowerInvariant()
+            If src(j).Kind <> TokenKind.Word OrElse Not numeric.ContainsKey(table) Then Continue For
+            ' With a qualifier, only the table of that name or alias counts.
+            Dim named = If(j + 1 < src.Count AndAlso src(j + 1).Upper = "AS" AndAlso j + 2 < src.Count, src(j + 2), If(j + 1 < src.Count, src(j + 1), src(j)))
+            If qualifier IsNot Nothing AndAlso table <> qualifier AndAlso named.Value.ToLowerInvariant() <> qualifier Then Continue For
+            If numeric(table).Contains(column) Then Return True
+        Next
+        Return False
     End Function
 End Module

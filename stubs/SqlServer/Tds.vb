@@ -12,6 +12,7 @@ Public Class TdsConnection
     Private ReadOnly _client As TcpClient
     Private ReadOnly _stream As NetworkStream
     Private ReadOnly _pg As NpgsqlConnection
+    Private _numeric As Dictionary(Of String, HashSet(Of String))
     Private Shared ReadOnly Collation As Byte() = {&H9, &H4, &HD0, &H0, &H34}
     Private Shared ReadOnly BaseDate As New DateTime(1900, 1, 1)
 
@@ -182,7 +183,7 @@ Public Class TdsConnection
             Next
         ElseIf TypeOf node Is IfNode Then
             Dim cond = DirectCast(node, IfNode)
-            Using cmd = Command("SELECT EXISTS " & TSql.ToPostgres(cond.Condition), parameters)
+            Using cmd = Command("SELECT EXISTS " & TSql.ToPostgres(cond.Condition, NumericColumns()), parameters)
                 Dim branch = If(CBool(cmd.ExecuteScalar()) Xor cond.Negate, cond.ThenPart, cond.ElsePart)
                 If branch IsNot Nothing Then Run(branch, parameters, results)
             End Using
@@ -190,7 +191,7 @@ Public Class TdsConnection
             Dim tokens = DirectCast(node, StatementNode).Tokens
             Dim first = tokens.Find(Function(t) t.Kind <> TokenKind.Space)
             If first Is Nothing OrElse first.Upper = "SET" Then Return
-            Using cmd = Command(TSql.ToPostgres(tokens), parameters), reader = cmd.ExecuteReader()
+            Using cmd = Command(TSql.ToPostgres(tokens, NumericColumns()), parameters), reader = cmd.ExecuteReader()
                 If reader.FieldCount = 0 Then
                     results.Add(Done(&H10, Math.Max(reader.RecordsAffected, 0)))
                 Else
@@ -199,6 +200,22 @@ Public Class TdsConnection
             End Using
         End If
     End Sub
+
+    ''' <summary>The numeric columns of each table and view, read from the catalog on first use.</summary>
+    Private Function NumericColumns() As Dictionary(Of String, HashSet(Of String))
+        If _numeric Is Nothing Then
+            _numeric = New Dictionary(Of String, HashSet(Of String))
+            Using cmd As New NpgsqlCommand("SELECT table_name, column_name FROM information_schema.columns WHERE table_schema = current_schema() AND data_type IN ('smallint', 'integer', 'bigint', 'numeric', 'real', 'double precision')", _pg),
+                  reader = cmd.ExecuteReader()
+                While reader.Read()
+                    Dim table = reader.GetString(0).ToLowerInvariant()
+                    If Not _numeric.ContainsKey(table) Then _numeric(table) = New HashSet(Of String)
+                    _numeric(table).Add(reader.GetString(1).ToLowerInvariant())
+                End While
+            End Using
+        End If
+        Return _numeric
+    End Function
 
     Private Function Command(sql As String, parameters As Dictionary(Of String, String)) As NpgsqlCommand
         Dim cmd As New NpgsqlCommand(sql, _pg)
