@@ -5,7 +5,7 @@ INSERT INTO m_permission_level (position, user_level) VALUES (N'DEGM', 1), (N'DM
 INSERT INTO m_position (post_id, post_name) VALUES (1, N'OP'), (2, N'GL'), (3, N'UL'), (4, N'TL'), (5, N'CS'), (6, N'TM'), (7, N'CM'), (8, N'DDM'), (9, N'DM'), (10, N'DEGM');
 INSERT INTO m_Qualification (ID, Qualification) VALUES (1, N'High school'), (2, N'Diploma'), (3, N'Bachelor');
 INSERT INTO m_step (step_id, step_name) VALUES (N'ST1', N'Step 1'), (N'ST2', N'Step 2'), (N'ST3', N'Step 3'), (N'ST4', N'Step 4'), (N'ST5', N'Step 5'), (N'ST6', N'Step 6');
-INSERT INTO m_grade (grade) VALUES (N'A'), (N'B'), (N'C'), (N'D');
+INSERT INTO m_grade (grade) VALUES (N'A+'), (N'A'), (N'B'), (N'C'), (N'D');
 INSERT INTO m_job (job_id, job_name, div_id) VALUES (N'J01', N'Assembly operator', N'DIV1'), (N'J02', N'Maintenance technician', N'DIV1'), (N'J21', N'Inspector', N'DIV2');
 INSERT INTO m_flow (step_id, Qualify_request, Qualify_verify, Qualify_approve) VALUES
     (N'ST1', N'OP', N'GL/UL/TL', N'GL/CS/TM/TL'), (N'ST2', N'OP', N'GL/UL/TL', N'CS/TM'), (N'ST3', N'OP', N'GL/CS/TM/TL', N'DDM/CS/CM/TM'),
