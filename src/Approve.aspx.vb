@@ -384,7 +384,7 @@ Public Class Approve
         myDb.DeleteRecord(data1.DeleteFlowApproveTimestamp(FlowID, NextStep, 1))
         '-----------'
         Dim MailList As ArrayList = New ArrayList()
-        If stepNow <> 3 Then
+        If stepNow <> 3 OrElse RdReject.Checked Then
             For i = 0 To dt.Rows.Count - 1
                 Dim nextEmpID = dt.Rows(i)("emp_id").ToString()
                 Dim fullname = dt.Rows(i)("name_en").ToString()

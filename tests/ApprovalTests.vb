@@ -32,14 +32,13 @@ Public Class ApprovalTests
         Return b.Html
     End Function
 
-    Private Shared Function MailTo(address As String) As String
+    ''' <summary>The bodies of the mails sent to the address, oldest first.</summary>
+    Private Shared Function MailsTo(address As String) As List(Of String)
         Dim log = IO.File.ReadAllText(IO.Path.Combine(AppContext.BaseDirectory, "../../../../.state/mail.log"))
-        Dim messages = log.Split("---------- MESSAGE FOLLOWS ----------")
-        Dim message = messages.LastOrDefault(Function(m) m.Contains("To: " & address))
-        If message Is Nothing Then Return Nothing
+        Dim messages = log.Split("---------- MESSAGE FOLLOWS ----------").Where(Function(m) m.Contains("To: " & address))
         ' The HTML body comes base64-encoded after its headers.
-        Dim body = message.Substring(message.IndexOf(vbLf & vbLf)).Split("------------ END MESSAGE")(0)
-        Return Encoding.UTF8.GetString(Convert.FromBase64String(Regex.Replace(body, "\s", "")))
+        Return messages.Select(Function(message) Encoding.UTF8.GetString(Convert.FromBase64String(Regex.Replace(
+            message.Substring(message.IndexOf(vbLf & vbLf)).Split("------------ END MESSAGE")(0), "\s", "")))).ToList()
     End Function
 
     <Fact>
@@ -60,7 +59,7 @@ Public Class ApprovalTests
         Assert.Equal("already exists!", Browser.Alert(b.AsyncPostBack(Panel, "ctl00$MainContent$GVEmp", "Add$0")))
         Dim sent = SendTo(b, 0)
         Assert.Contains("<td>Suda Ngamta</td><td>GL</td><td>Next</td>", Regex.Replace(sent, "<td[^>]*>", "<td>"))
-        Assert.Contains("E010 ชัยวัฒน์ ดีงาม", MailTo("e011@example.test"))
+        Assert.Contains("E010 ชัยวัฒน์ ดีงาม", MailsTo("e011@example.test").Last())
         ' J2: the requester's tracker follows Step_next.
         Dim status As New Browser("E010")
         status.Get("/AssessmentList")
@@ -78,7 +77,7 @@ Public Class ApprovalTests
         ' Step 2 of ST2 offers the CS and TM of the section.
         Assert.Contains("<td>Kamol Jaiyen</td>", v.Html)
         SendTo(v, 0)
-        Assert.Contains("E010 ชัยวัฒน์ ดีงาม", MailTo("e012@example.test"))
+        Assert.Contains("E010 ชัยวัฒน์ ดีงาม", MailsTo("e012@example.test").Last())
 
         Dim a As New Browser("E012")
         a.Get("/approve?id=E010&dv=DIV2&step=3&year=" & year)
@@ -117,6 +116,17 @@ Public Class ApprovalTests
         Dim stale = list.AsyncPostBack("ctl00$MainContent$UpdatePanel5", "ctl00$MainContent$GridViewStatus$ctl02$LnkView")
         Assert.Equal("ข้อมูลมีการเปลี่ยนแปลงไปแล้ว ข้อมูลจะทำการ Refresh", Browser.Alert(stale))
         Assert.DoesNotContain("window.open", stale)
+
+        ' A rejection at the approve stage also goes back to the requester at step 1, with a mail.
+        r.Get("/Approve")
+        SendTo(r, 0)
+        v.Get("/approve?id=E008&dv=DIV1&step=2&year=" & year)
+        SendTo(v, 0)
+        Dim mails = MailsTo("e008@example.test").Count
+        v.Get("/approve?id=E008&dv=DIV1&step=3&year=" & year)
+        SendTo(v, 0, reject:=True)
+        Assert.Contains("(1/3) Request", MyProcessing("E008"))
+        Assert.Equal(mails + 1, MailsTo("e008@example.test").Count)
 
         ' "All" with a stage filter, for a manager of the division.
         Dim m As New Browser("E003")
