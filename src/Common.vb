@@ -148,6 +148,15 @@ Public Class Common
         ddl.SelectedIndex = 0
     End Sub
 
+    ''' <summary>
+    ''' The signed-in user's row of StrGetUser (no row when the user is not registered). The report
+    ''' pages take the division, permission and level from here, not from the request.
+    ''' </summary>
+    Public Shared Function GetUser() As DataTable
+        Dim name As String = If(HttpContext.Current.User?.Identity.Name, "")
+        Return New Db().GetDatable(New Data().StrGetUser(name.Substring(name.LastIndexOf("\") + 1)))
+    End Function
+
     Public Shared Function GetHostURL() As String
         Return System.Configuration.ConfigurationManager.AppSettings("HostURL")
     End Function

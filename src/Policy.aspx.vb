@@ -5,8 +5,10 @@ Public Class Policy
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         If Not IsPostBack Then
-            Dim div As String = Request.QueryString("dv")
-            Dim pm As Int32 = Int32.Parse(Request.QueryString("pm"))
+            Dim user As DataTable = GetUser()
+            If user.Rows.Count = 0 Then Return
+            Dim div As String = user.Rows(0)("division").ToString
+            Dim pm As Int32 = Int32.Parse(user.Rows(0)("permission").ToString)
             Dim D_Div As String = Nothing
             If Not (pm = 4 Or pm = 0) Then D_Div = div
             Dim DT_Div As DataTable = (New Db).GetDatable((New Data).StrGetDiv(D_Div))

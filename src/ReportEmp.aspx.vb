@@ -4,7 +4,9 @@ Public Class ReportEmp
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         If Not IsPostBack Then
 
-            Dim div As String = Request.QueryString("dv")
+            Dim user As DataTable = GetUser()
+            If user.Rows.Count = 0 Then Return
+            Dim div As String = user.Rows(0)("division").ToString
             radPass.Checked = True
             NameVisible(False)
             divGV.Visible = False
@@ -12,7 +14,7 @@ Public Class ReportEmp
             FunctionChange("1", lnkPerAssessment)
             DivValidate.Visible = False
 
-            Dim pms As Integer = Integer.Parse(Request.QueryString("pm"))
+            Dim pms As Integer = Integer.Parse(user.Rows(0)("permission").ToString)
             Dim strDiv As String = Nothing
             If Not (pms = 4 Or pms = 0) Then
                 strDiv = div
@@ -216,8 +218,9 @@ Public Class ReportEmp
     End Sub
     Private Sub LnkFill_Click(sender As Object, e As EventArgs) Handles LnkFill.Click
         Dim div As String = DDLdiv.SelectedValue
-        Dim level As String = Request.QueryString("lv")
-        Dim pms As String = Request.QueryString("pm")
+        Dim user As DataTable = GetUser()
+        Dim level As String = user.Rows(0)("user_level").ToString
+        Dim pms As String = user.Rows(0)("permission").ToString
 
         Dim dt As DataTable = New Db().GetDatable(New Data().StrSearchEMP(txtSearch.Text, div, level, pms))
         If HiddenField1.Value = "3" Then

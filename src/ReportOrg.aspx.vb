@@ -5,8 +5,10 @@ Public Class ReportOrg
     Inherits System.Web.UI.Page
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         If Not (IsPostBack) Then
-            Dim div As String = Request.QueryString("dv")
-            Dim pm As Integer = Integer.Parse(Request.QueryString("pm"))
+            Dim user As DataTable = GetUser()
+            If user.Rows.Count = 0 Then Return
+            Dim div As String = user.Rows(0)("division").ToString
+            Dim pm As Integer = Integer.Parse(user.Rows(0)("permission").ToString)
 
             Dim divFilter As String = Nothing
             If Not (pm = 4 Or pm = 0) Then divFilter = div
@@ -212,7 +214,7 @@ Public Class ReportOrg
                     dRow("Items") = If(dataItem Is Nothing, 0, dataItem("Item"))
                     dRow("CanDo") = If(dataCando Is Nothing, 0, dataCando("CanDo"))
 
-                    Dim percent As Double = CInt(If(dataCando Is Nothing, 0, dataCando("CanDo"))) / CInt(If(dataItem Is Nothing, 0, dataItem("Item")))
+                    Dim percent As Double = If(dataItem Is Nothing, 0, CInt(If(dataCando Is Nothing, 0, dataCando("CanDo"))) / CInt(dataItem("Item")))
                     dRow("percent") = percent
                     dtRptResult.Rows.Add(dRow)
                 Next

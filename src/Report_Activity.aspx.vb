@@ -8,11 +8,12 @@ Public Class ReportActivity
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         If Not IsPostBack Then
-            Dim div As String = Request.QueryString("dv")
-            ' Integer.Parse throws when "pm" is missing or not a whole number.
-            Dim pm As Integer = Integer.Parse(Request.QueryString("pm"))
+            Dim user As DataTable = GetUser()
+            If user.Rows.Count = 0 Then Return
+            Dim div As String = user.Rows(0)("division").ToString
+            Dim pm As Integer = Integer.Parse(user.Rows(0)("permission").ToString)
             Dim div1 As String = Nothing
-            ' A pm of 4 or 0 leaves div1 Nothing; any other pm passes the query division on to
+            ' A pm of 4 or 0 leaves div1 Nothing; any other pm passes the user's division on to
             ' StrGetDiv.
             If pm = 4 Or pm = 0 Then
             Else

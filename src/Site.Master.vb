@@ -28,13 +28,6 @@ Public Class SiteMaster
                 LbPosition.Text = dt.Rows(0)("position").ToString
                 LbScope.Text = "(Permission : " & dt.Rows(0)("description").ToString & ")"
 
-                ' The report pages read the division, permission and level from the query string.
-                Dim query As String = "?dv=" & HttpUtility.UrlEncode(LbDiv.Text) & "&pm=" & LbPermission.Text & "&lv=" & LbLevel.Text
-                nav1.HRef &= query
-                nav2.HRef &= query
-                nav3.HRef &= query
-                nav4.HRef &= query
-
                 Dim s As String = Request.Url.AbsolutePath
 
                 ' Resetting every link first leaves at most one marked active.

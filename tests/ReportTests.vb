@@ -4,7 +4,6 @@ Imports Xunit
 
 Public Class ReportTests
     Private Const Panel As String = "ctl00$MainContent$UpdatePanel1"
-    Private Const Query As String = "?dv=DIV1&pm=4&lv=2"
 
     ''' <summary>The rows of the report table for a data set, each row's cells joined with "|".</summary>
     Private Shared Function Rows(html As String, dataSet As String) As List(Of String)
@@ -20,9 +19,24 @@ Public Class ReportTests
     End Function
 
     <Fact>
+    Public Sub J10_J13_ReportsListTheDivisionsOfTheUsersPermission()
+        ' E001 (permission 1, DIV1) sees only DIV1, whatever the address says; E005 (permission 4) sees all.
+        ' Each page with the link that shows its division list, if one is needed.
+        For Each page In {"/Policy|LinkTarget", "/ReportOrg|", "/ReportEmp|LnkSearch", "/Report_Activity|"}.Select(Function(p) p.Split("|"c))
+            For Each user In {"E001", "E005"}
+                Dim b As New Browser(user)
+                b.Get(page(0) & "?dv=DIV2&pm=4&lv=1")
+                If page(1) <> "" Then b.AsyncPostBack(Panel, "ctl00$MainContent$" & page(1))
+                Assert.Equal("DIV1", b.Field("DDLdiv"))
+                Assert.Equal(user = "E005", b.Html.Contains(">DIV2</option>"))
+            Next
+        Next
+    End Sub
+
+    <Fact>
     Public Sub J10_PolicyReports()
         Dim b As New Browser("E005")
-        b.Get("/Policy" & Query)
+        b.Get("/Policy")
         Dim html = Go(b)
         Assert.Contains("J-CoM REPORT : Division : DIV1</h3>", html)
         Assert.Contains("2026|3|3|3|1", Rows(html, "target_all_year"))
@@ -43,7 +57,7 @@ Public Class ReportTests
     <Fact>
     Public Sub J11_TargetReportByYearAndDepartment()
         Dim b As New Browser("E005")
-        b.Get("/ReportOrg" & Query)
+        b.Get("/ReportOrg")
         ' The latest year of each employee: E002 at A in 2025, not C as in 2024.
         Dim html = Go(b)
         Assert.Contains("E002|A|J01|ST4|2025|DIV1|Production|Assembly", Rows(html, "target_result"))
@@ -68,12 +82,16 @@ Public Class ReportTests
     <Fact>
     Public Sub J11_UpgradeSubjectGradeRankingAndSpecialReports()
         Dim b As New Browser("E005")
-        b.Get("/ReportOrg" & Query)
+        b.Get("/ReportOrg")
         b.AsyncPostBack(Panel, "ctl00$MainContent$lnkUpgrade")
         b.SetField("DDLYear", "2025")
         Dim html = Go(b)
         Assert.Equal({"1|On-the-job training|1|10", "2|Classroom|1|4", "3|Self-study|0|0"}, Rows(html, "Upgrade"))
         Assert.Equal({"P|2|1|0.5", "D|3|1|0.333333333333333", "C|2|0|0", "A|1|0|0"}, Rows(html, "pdca"))
+        ' A category without items at the step shows 0, not NaN.
+        b.SetField("DDLStep", "ST4")
+        Assert.Equal({"P|1|1|1", "D|1|1|1", "C|0|0|0", "A|0|0|0"}, Rows(Go(b), "pdca"))
+        b.SetField("DDLStep", "--All--")
         Assert.Contains("ST4|S41|[S41] Team leading|J01|DIV1|2|2|1", Rows(Go(b, "lnkSubject"), "subject"))
         Assert.Contains("ST4|T411|[T411] Coaching|J01|2|2|1", Rows(Go(b, "lnkSubtask"), "subtask"))
         ' A stored A shows as A+ when the exams of its step are passed.
@@ -94,7 +112,7 @@ Public Class ReportTests
     <Fact>
     Public Sub J12_PersonalReports()
         Dim b As New Browser("E005")
-        b.Get("/ReportEmp" & Query)
+        b.Get("/ReportEmp")
         b.AsyncPostBack(Panel, "ctl00$MainContent$LnkSearch")
         ' The search runs only from three characters on.
         b.SetField("txtSearch", "So")
@@ -133,7 +151,7 @@ Public Class ReportTests
     <Fact>
     Public Sub J13_CoursesActivitiesAndAttachments()
         Dim b As New Browser("E005")
-        b.Get("/Report_Activity" & Query)
+        b.Get("/Report_Activity")
         Dim html = Go(b)
         Assert.Contains("<td>Safety for new operators</td>", html)
         Assert.Contains("window.open('http://intranet.example/RENTEVIA/rentevia/(2)%20Attachment/course/DIV1/C02.pdf');",

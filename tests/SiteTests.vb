@@ -14,7 +14,6 @@ Public Class SiteTests
         Assert.Equal("OP", b.Text("LbPosition"))
         Assert.Equal("1", b.Text("LbPermission"))
         Assert.Equal("10", b.Text("LbLevel"))
-        Assert.Contains("href=""Policy?dv=DIV1&amp;pm=1&amp;lv=10""", b.Html)
         b.Get("/")
         Assert.Equal("Somchai Jaidee", b.Text("LbName"))
     End Sub
