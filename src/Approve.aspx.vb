@@ -15,6 +15,7 @@ Public Class Approve
             Dim year As String = GetYearByFactory()
 
             Dim userData As DataTable = (New Db().GetDatable(New Data().StrGetUser(GetID())))
+            If userData.Rows.Count = 0 Then Return
             Dim empid = userData.Rows(0)("emp_ID").ToString()
             If EmpID1 = "" Then
                 EmpID1 = empid
@@ -198,7 +199,7 @@ Public Class Approve
 
     End Sub
     Private Function GetID() As String
-        Dim ActiveID As String = System.Web.HttpContext.Current.User.Identity.Name
+        Dim ActiveID As String = If(System.Web.HttpContext.Current.User?.Identity.Name, "")
         'Strip out the domain name portion of ActiveID
         Dim Index As Integer = ActiveID.LastIndexOf("\")
         Return ActiveID.Substring(Index + 1)

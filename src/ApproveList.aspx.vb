@@ -16,11 +16,12 @@ Public Class ApproveList
         End If
     End Sub
     Private Function GetID() As String
-        Dim CurrentWinLoginID As String = System.Web.HttpContext.Current.User.Identity.Name
+        Dim CurrentWinLoginID As String = If(System.Web.HttpContext.Current.User?.Identity.Name, "")
         Return CurrentWinLoginID.Substring(CurrentWinLoginID.LastIndexOf("\") + 1)
     End Function
     Private Sub BindGridViewStatusAll()
         Dim dt As DataTable = New Db().GetDatable(New Data().StrGetUser(GetID))
+        If dt.Rows.Count = 0 Then Return
         Dim Division As String = dt.Rows(0).Item("division").ToString
         Dim Permission As Integer = CInt(dt.Rows(0).Item("permission").ToString)
         Dim UserLevel As String = dt.Rows(0).Item("user_level").ToString

@@ -11,6 +11,7 @@ Public Class Assessment
 
             ScriptManager.RegisterStartupScript(Me, Me.GetType(), "RestoreScroll", "restoreScrollPosition();", True)
             Dim Dt As DataTable = New Db().GetDatable(New Data().StrGetUser(GetID))
+            If Dt.Rows.Count = 0 Then Return
 
             Dim div As String = Dt.Rows(0)("division").ToString()
             Dim step_id As String = Dt.Rows(0)("step_id").ToString()
@@ -82,7 +83,7 @@ Public Class Assessment
     End Sub
 
     Private Function GetID() As String
-        Dim currentUser As String = HttpContext.Current.User.Identity.Name
+        Dim currentUser As String = If(HttpContext.Current.User?.Identity.Name, "")
         Dim winName As String = currentUser.Substring(currentUser.LastIndexOf("\") + 1)
         Return winName
     End Function

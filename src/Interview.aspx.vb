@@ -18,7 +18,7 @@ Public Class Interview
 
             'show user detail
             Dim dt As DataTable = New Db().GetDatable(New Data().StrGetUser(GetID))
-            ' This expects the user query to return at least one row; an empty table throws here.
+            If dt.Rows.Count = 0 Then Return
             Dim strDiv As String = dt.Rows(0)("division").ToString
             Dim strStep As String = dt.Rows(0)("step_id").ToString
             Dim strJob As String = dt.Rows(0)("job_id").ToString
@@ -113,7 +113,7 @@ Public Class Interview
 
     Private Function GetID() As String
 
-        Dim Name As String = HttpContext.Current.User.Identity.Name
+        Dim Name As String = If(HttpContext.Current.User?.Identity.Name, "")
         Dim id As String = Name.Substring(Name.LastIndexOf("\") + 1)
 
         Return id

@@ -58,7 +58,7 @@ Public Class SiteMaster
 
     End Sub
     Private Function GetID() As String
-        Dim s As String = HttpContext.Current.User.Identity.Name
+        Dim s As String = If(HttpContext.Current.User?.Identity.Name, "")
         Return s.Substring(s.LastIndexOf("\") + 1)
     End Function
 End Class

@@ -24,6 +24,10 @@ Public Class SiteTests
         b.Get("/Index.aspx")
         Assert.Equal("E999: user is not registered", b.Text("h4"))
         Assert.Equal("", b.Text("LbName"))
+        ' The other pages open without a server error, empty.
+        For Each page In {"/AssessmentList", "/Assessment", "/Interview", "/ApproveList", "/Approve", "/Policy", "/ReportOrg", "/ReportEmp", "/Report_Activity"}
+            Assert.Equal(HttpStatusCode.OK, b.Get(page))
+        Next
     End Sub
 
     <Fact>
