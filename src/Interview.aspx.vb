@@ -167,36 +167,6 @@ Public Class Interview
             PassObjective = True
         End If
 
-        'INSERT INTERVIEW ───────────────────────────────────────────────────────────────────────────────────────────────────────────────────
-        Dim db As New Db
-        ' Saving replaces the whole set of interview scores for this employee and year, so
-        ' questions cleared on the form lose their old score.
-        db.DeleteInterviewScore(empID, CInt(strYear))
-
-        Dim strInsert As String = "INSERT INTO emp_interview (emp_ID, Interview_ID, score, year) VALUES "
-        Dim clause As New List(Of String)
-
-        For Each row As GridViewRow In GvInterview.Rows
-            ' Each grid row's data key is the interview number that is stored with its score.
-            Dim interviewNo As String = GvInterview.DataKeys(row.RowIndex).Value.ToString()
-            Dim txtScore As TextBox = DirectCast(row.FindControl("txtScore"), TextBox)
-
-            Dim score As Decimal
-            ' Blank, non-numeric, zero or negative scores are left out, so no row is written for
-            ' them.
-            If Decimal.TryParse(txtScore.Text, score) AndAlso score > 0 Then
-                ' Scores are written with two decimals (7.5 becomes 7.50), and single quotes in
-                ' the key values are doubled inside the SQL literals.
-                clause.Add($"('{empID.Replace("'", "''")}', '{interviewNo.Replace("'", "''")}', {score:F2}, {CInt(strYear)})")
-            End If
-        Next
-
-        ' With no scored rows, the statement would have no VALUES list, so nothing is sent.
-        If clause.Count > 0 Then
-            strInsert &= String.Join(",", clause)
-            db.SaveTest(strInsert)
-        End If
-
         'INSERT EXAMINATION ───────────────────────────────────────────────────────────────────────────────────────────────────────────────────────
         Dim TT_Interview As Double = 0
         Dim Per_Interview As Double = 0
@@ -230,6 +200,36 @@ Public Class Interview
                 PassInterview = True
             End If
 
+        End If
+
+        'INSERT INTERVIEW ───────────────────────────────────────────────────────────────────────────────────────────────────────────────────
+        Dim db As New Db
+        ' Saving replaces the whole set of interview scores for this employee and year, so
+        ' questions cleared on the form lose their old score.
+        db.DeleteInterviewScore(empID, CInt(strYear))
+
+        Dim strInsert As String = "INSERT INTO emp_interview (emp_ID, Interview_ID, score, year) VALUES "
+        Dim clause As New List(Of String)
+
+        For Each row As GridViewRow In GvInterview.Rows
+            ' Each grid row's data key is the interview number that is stored with its score.
+            Dim interviewNo As String = GvInterview.DataKeys(row.RowIndex).Value.ToString()
+            Dim txtScore As TextBox = DirectCast(row.FindControl("txtScore"), TextBox)
+
+            Dim score As Decimal
+            ' Blank, non-numeric, zero or negative scores are left out, so no row is written for
+            ' them.
+            If Decimal.TryParse(txtScore.Text, score) AndAlso score > 0 Then
+                ' Scores are written with two decimals (7.5 becomes 7.50), and single quotes in
+                ' the key values are doubled inside the SQL literals.
+                clause.Add($"('{empID.Replace("'", "''")}', '{interviewNo.Replace("'", "''")}', {score:F2}, {CInt(strYear)})")
+            End If
+        Next
+
+        ' With no scored rows, the statement would have no VALUES list, so nothing is sent.
+        If clause.Count > 0 Then
+            strInsert &= String.Join(",", clause)
+            db.SaveTest(strInsert)
         End If
 
         Dim strStepExam As String = lbStep.InnerText

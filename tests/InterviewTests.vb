@@ -38,6 +38,13 @@ Public Class InterviewTests
         Assert.Equal("", b.Field("GvInterview$ctl03$txtScore"))
         Assert.Contains("(2)%20Attachment/pdf/E001.pdf", b.AsyncPostBack("UpdatePanel1", "BtnAttachInterview"))
 
+        ' A save that stops at the missing interview total writes no scores either.
+        b.SetField("Num_InterTTL", "")
+        b.SetField("GvInterview$ctl02$txtScore", "3")
+        Assert.Equal("กรอกข้อมูลไม่ครบถ้วน", Save(b))
+        b.Get("/Interview")
+        Assert.Equal("7.5", b.Field("GvInterview$ctl02$txtScore"))
+
         ' J2: the objective test stamp shows on the status page.
         b.Get("/AssessmentList")
         Assert.Matches("LbUpdate2"" style=""color:Black;"">" & Date.Now.ToString("yyyy-MM-dd"), b.Html)
