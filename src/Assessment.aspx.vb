@@ -94,6 +94,15 @@ Public Class Assessment
 
         ' Add a temporary column.
         EvaAll.Columns.Add("temp", GetType(System.Int32))
+        ' Methods chosen or reset since the last save stay on the questions that are listed again.
+        If ViewState("DataDefault") IsNot Nothing Then
+            For Each edited As DataRow In CType(ViewState("DataDefault"), DataTable).Select("temp IS NOT NULL")
+                For Each row As DataRow In EvaAll.Select("question_id = '" & edited("question_id").ToString.Replace("'", "''") & "'")
+                    row("p_method_id") = edited("p_method_id")
+                    row("temp") = edited("temp")
+                Next
+            Next
+        End If
 
         EvaAll.DefaultView.Sort = "subject_id,subtask_id,question_id ASC"
         Dim dvEva As New DataView(EvaAll)
@@ -997,6 +1006,7 @@ Public Class Assessment
 
         dbHelper.UpdatejobStep(DDLJob.SelectedValue, DDLStep.Text, Emp, div)
         'RePage
+        ViewState("DataDefault") = Nothing
         BindGvEva()
 
         ScriptManager.RegisterStartupScript(Me, Me.GetType(), "alert", "alert('บันทึกข้อมูลเรียบร้อย');", True)

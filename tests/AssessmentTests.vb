@@ -78,6 +78,13 @@ Public Class AssessmentTests
         delta = ChooseMethod(b, 1, "P1")
         Assert.Contains("Total = 4/4 : 100%(A) Main = 2/2 : 100%(A)", delta)
         Assert.Matches("id=""tsGrade"">A<", delta)
+        ' A search or a change of job keeps the methods chosen so far.
+        b.SetField("TxtSearch", "S32")
+        b.AsyncPostBack("UpdatePanel4", "BtnSearch")
+        Assert.Equal("4", b.Text("lbTestOK"))
+        b.SetField("DDLJob", "J02")
+        b.AsyncPostBack("UpdatePanel5", "DDLJob")
+        Assert.Equal("4", b.Text("lbTestOK"))
     End Sub
 
     <Fact>
