@@ -120,8 +120,8 @@ Public Class Common
             
             rpt.LocalReport.Refresh()
         Catch ex As Exception
-            ' Errors stop here and are never passed on to the caller.
-            MsgBox(ex.Message)
+            ' The error is shown to the user in the browser.
+            ScriptManager.RegisterStartupScript(rpt.Page, rpt.Page.GetType(), "alert", "alert('" & HttpUtility.JavaScriptStringEncode(ex.Message) & "');", True)
         End Try
     End Sub
 
