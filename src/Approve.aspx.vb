@@ -134,7 +134,7 @@ Public Class Approve
 
 
                     row("Next_Year") = If(sumMethod IsNot DBNull.Value, CInt(sumMethod), 0)
-                    row("Next_YearPer") = Math.Ceiling(((If(sumMethod IsNot DBNull.Value, CInt(sumMethod), 0) / If(dt4.Compute("SUM(score)", "") IsNot DBNull.Value, sumnext, 0)) * 100)) & "%"
+                    row("Next_YearPer") = If(sumnext Is DBNull.Value, 0, Math.Ceiling(((If(sumMethod IsNot DBNull.Value, CInt(sumMethod), 0) / sumnext) * 100))) & "%"
                     NewdtMethod.Rows.Add(row)
                 Next
                 Dim rowall2 As DataRow = NewdtMethod.NewRow()
@@ -166,22 +166,30 @@ Public Class Approve
                     lbGrade1.InnerText = dt7.Rows(0)("grade").ToString()
                     lbLevel1.InnerText = dt7.Rows(0)("Qualification").ToString()
                     lbPosition1.InnerText = dt7.Rows(0)("position").ToString()
+                End If
 
+                If dt7.Rows.Count > 1 Then
                     lbYear2.InnerText = dt7.Rows(1)("year").ToString()
                     lbStep2.InnerText = dt7.Rows(1)("step").ToString()
                     lbGrade2.InnerText = dt7.Rows(1)("grade").ToString()
                     lbLevel2.InnerText = dt7.Rows(1)("Qualification").ToString()
                     lbPosition2.InnerText = dt7.Rows(1)("position").ToString()
+                End If
+                If dt7.Rows.Count > 2 Then
                     lbYear3.InnerText = dt7.Rows(2)("year").ToString()
                     lbStep3.InnerText = dt7.Rows(2)("step").ToString()
                     lbGrade3.InnerText = dt7.Rows(2)("grade").ToString()
                     lbLevel3.InnerText = dt7.Rows(2)("Qualification").ToString()
                     lbPosition3.InnerText = dt7.Rows(2)("position").ToString()
+                End If
+                If dt7.Rows.Count > 3 Then
                     lbYear4.InnerText = dt7.Rows(3)("year").ToString()
                     lbStep4.InnerText = dt7.Rows(3)("step").ToString()
                     lbGrade4.InnerText = dt7.Rows(3)("grade").ToString()
                     lbLevel4.InnerText = dt7.Rows(3)("Qualification").ToString()
                     lbPosition4.InnerText = dt7.Rows(3)("position").ToString()
+                End If
+                If dt7.Rows.Count > 4 Then
                     lbYear5.InnerText = dt7.Rows(4)("year").ToString()
                     lbStep5.InnerText = dt7.Rows(4)("step").ToString()
                     lbGrade5.InnerText = dt7.Rows(4)("grade").ToString()
@@ -450,6 +458,8 @@ Public Class Approve
             msg.IsBodyHtml = True ' Enable if using HTML content
             ' Send the email
             smtp.Send(msg)
+            msg.Dispose()
+            smtp.Dispose()
         Catch ex As Exception
             LbErr.Text = "Error: " & ex.Message
         End Try
@@ -522,8 +532,8 @@ Public Class Approve
         If Not NewReq Then
             dt = New Db().GetDatable(New Data().StrGetFlowStatusListMy(MyEmpID, EmpID, AppYear)) 'my Record already Send
             If dt.Rows.Count = 0 Then
-                ScriptManager.RegisterStartupScript(Me, Me.GetType(), "alert", "alert('empID: " & EmpID & " already approved!');", True)
-                Response.Redirect(Request.Url.ToString())
+                ScriptManager.RegisterStartupScript(Me, Me.GetType(), "alert", "alert('empID: " & EmpID & " already approved!'); window.location.href=window.location.href;", True)
+                Return
             End If
         End If
         ScriptManager.RegisterStartupScript(Me, Me.GetType(), "confirmAction", "confirmAction();", True)

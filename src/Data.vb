@@ -34,12 +34,12 @@ Public Class Data
 
     ''' <summary>
     ''' Builds the candidate list of next approvers. The scope comes from the (Step_id, iStep) pair:
-    ''' group_id, section or whole division. Only ST1 to ST6 with iStep 1 or 2 produce a WHERE
-    ''' clause. Any other pair leaves SqlStep empty.
+    ''' group_id, section or whole division. Only ST1 to ST6 with iStep 1 or 2 list anybody; any other
+    ''' pair lists nobody. Candidates without an email_new are left out.
     ''' </summary>
     Public Function StrGetFlowNextStep(Step_id As String, iStep As Integer, Group_ID As String, div_Id As String, dept As String, section As String) As String
-        ' Stays empty unless one of the branches below matches.
-        Dim SqlStep As String = ""
+        ' Matches nobody unless one of the branches below matches.
+        Dim SqlStep As String = "WHERE 1 = 0"
         Dim strSQL As String = "SELECT v_employee.emp_ID, v_employee.name_th, v_employee.name_en, v_employee.education, v_employee.division, v_employee.department, v_employee.section, v_employee.group_id, v_employee.position, 
                          v_employee.Qualification, v_employee.start_date, v_employee.job_id, v_employee.step_id,users.ID, v_employee.email, ISNULL(NULLIF(v_employee.email_new, ''), '-') AS email_new
                         FROM v_employee INNER JOIN users ON v_employee.emp_ID = users.emp_ID "
@@ -103,11 +103,8 @@ Public Class Data
             End If
         End If
 
-        ' AND binds tighter than OR in SQL, so this condition attaches only to the last OR branch
-        ' of the chosen WHERE. For the ST1/iStep 1 list, only the TL branch is checked for
-        ' email_new. When SqlStep is empty, there is no WHERE, and this text extends the users
-        ' join's ON clause instead of filtering by division.
-        strSQL = strSQL + SqlStep + " AND (NOT (v_employee.email_new IS NULL))"
+        ' The branches are bracketed, so the email condition holds for each of them.
+        strSQL = strSQL + SqlStep.Replace("WHERE", "WHERE (") + ") AND (NOT (v_employee.email_new IS NULL))"
 
         Return strSQL
     End Function

@@ -53,6 +53,8 @@ Public Class ApprovalTests
         Assert.Equal("Inspector", b.Text("lbJob"))
         Assert.Contains("<td>Suda Ngamta</td>", b.Html)
         Assert.DoesNotContain("<td>Kamol Jaiyen</td>", b.Html)
+        ' The UL of the group has no mail address, so is no candidate.
+        Assert.DoesNotContain("<td>Weera Jaikla</td>", b.Html)
         Assert.Contains("<td>Request</td>", b.Html)
         ' J9: adding the same approver twice alerts.
         b.AsyncPostBack(Panel, "ctl00$MainContent$GVEmp", "Add$0")
@@ -91,6 +93,17 @@ Public Class ApprovalTests
         l.SetField("Scope", "rbAll")
         Dim all = l.AsyncPostBack("ctl00$MainContent$UpdatePanel5", "ctl00$MainContent$rbAll")
         Assert.Matches("<td style=""color:Green;"">Finished</td>", all)
+        ' Once finished, nobody is offered as next approver.
+        a.Get("/approve?id=E010&dv=DIV2")
+        Assert.DoesNotContain("<td>Somchai Jaidee</td>", a.Html)
+    End Sub
+
+    <Fact>
+    Public Sub J8_AShortFiveYearPlanShowsItsYears()
+        Dim b As New Browser("E003")
+        b.Get("/Approve")
+        Assert.Equal("2027", b.Text("lbYear2"))
+        Assert.Equal("", b.Text("lbYear3"))
     End Sub
 
     <Fact>
