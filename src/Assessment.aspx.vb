@@ -854,6 +854,12 @@ Public Class Assessment
             Exit Sub
         End If
 
+        ' Each year of the five-year plan is saved as a number.
+        If Not (IsNumeric(Txt_Year1.Text) And IsNumeric(Txt_Year2.Text) And IsNumeric(Txt_Year3.Text) And IsNumeric(Txt_Year4.Text) And IsNumeric(Txt_Year5.Text)) Then
+            ScriptManager.RegisterStartupScript(Me, Me.GetType(), "alert", "alert('กรอกข้อมูลไม่ครบถ้วน');", True)
+            Exit Sub
+        End If
+
 
         'Save
 

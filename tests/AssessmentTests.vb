@@ -130,6 +130,10 @@ Public Class AssessmentTests
         FillRecords(b)
         b.SetField("Txt_Committee", "")
         Assert.Equal("กรอกข้อมูลไม่ครบถ้วน", Save(b))
+        ' A year of the five-year plan left empty stops the save before anything is written.
+        FillRecords(b)
+        b.SetField("Txt_Year3", "")
+        Assert.Equal("กรอกข้อมูลไม่ครบถ้วน", Save(b))
     End Sub
 
     <Fact>
