@@ -216,7 +216,6 @@ Public Class Approve
         Dim FlowID As String = EmpID & "-" & year
         Dim dt As DataTable = New Db().GetDatable(New Data().StrGetFlowStatusDetail(FlowID, 1))
         Dim dt_new As New DataTable()
-        Dim NextStep = LbiStep.Text
         If newRequest Then
             Dim userData As DataTable = (New Db().GetDatable(New Data().StrGetUser(GetID())))
             dt_new.Columns.Add("Process", GetType(String))

@@ -11,7 +11,7 @@ Public Class ApproveList
         If Not IsPostBack Then
             rbMyProcessing.Checked = True
             Dim dt As DataTable = New Db().GetDatable(New Data().StrGetApproveProcess())
-            Common.LoadDDList(DDLStatus, dt, "Process", "step", "All", CStr(0))
+            Common.LoadDDList(DDLStatus, dt, "Process", "step", "All", "0")
             BindGridViewStatusAll()
         End If
     End Sub

@@ -84,8 +84,7 @@ Public Class Assessment
 
     Private Function GetID() As String
         Dim currentUser As String = If(HttpContext.Current.User?.Identity.Name, "")
-        Dim winName As String = currentUser.Substring(currentUser.LastIndexOf("\") + 1)
-        Return winName
+        Return currentUser.Substring(currentUser.LastIndexOf("\") + 1)
     End Function
     'ReadData#############################################################################################
     Protected Sub BindGvEva()
@@ -867,7 +866,7 @@ Public Class Assessment
         Dim year As String = LbYear.Text
         Dim div As String = lbDiv.InnerText
 
-        Dim lastDate As String = Now.ToString("yyyy-MM-dd HH:mm:ss", New CultureInfo("en-US")).ToString
+        Dim lastDate As String = Now.ToString("yyyy-MM-dd HH:mm:ss", New CultureInfo("en-US"))
         Dim dbHelper As Db = New Db()
 
         If Not Me.ViewState("DataDefault") Is Nothing Then
@@ -1048,7 +1047,6 @@ Public Class Assessment
 
     Protected Sub BtnSendApprove_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BtnSendApprove.Click
         Dim HostUrl As String = Common.GetHostURL()
-        Dim irpt_url As String = String.Format($"{HostUrl}/Approve")
-        Response.Redirect(irpt_url)
+        Response.Redirect($"{HostUrl}/Approve")
     End Sub
 End Class

@@ -39,9 +39,8 @@ Public Class Db
         Return dt
     End Function
     Public Sub DeleteRecord(ByVal sql As String)
-        Dim Strsql As String = sql
         Open_Conn()
-        Dim cmd As SqlCommand = New SqlCommand(Strsql, conn)
+        Dim cmd As SqlCommand = New SqlCommand(sql, conn)
         cmd.ExecuteNonQuery()
     End Sub
     Public Sub SaveApprove(ByVal emp_ID As String, ByVal div As String, year As Integer, cur_step As Integer, next_step As Integer)

@@ -114,9 +114,7 @@ Public Class Interview
     Private Function GetID() As String
 
         Dim Name As String = If(HttpContext.Current.User?.Identity.Name, "")
-        Dim id As String = Name.Substring(Name.LastIndexOf("\") + 1)
-
-        Return id
+        Return Name.Substring(Name.LastIndexOf("\") + 1)
 
     End Function
 
@@ -127,7 +125,7 @@ Public Class Interview
 
     Protected Sub BtnSave_Click(sender As Object, e As EventArgs) Handles BtnSave.Click
 
-        ' Validate RNum_NumOfExam
+        ' Validate Num_NumOfExam
         If Num_NumOfExam.Text = "" Then
             Num_NumOfExam.Focus()
             ScriptManager.RegisterStartupScript(Me, Me.GetType(), "alert", "alert('กรอกข้อมูลไม่ครบถ้วน');", True)
@@ -170,7 +168,7 @@ Public Class Interview
         'INSERT EXAMINATION ───────────────────────────────────────────────────────────────────────────────────────────────────────────────────────
         Dim TT_Interview As Double = 0
         Dim Per_Interview As Double = 0
-        Dim PassInterview As Boolean = vbFalse
+        Dim PassInterview As Boolean = False
         Dim div As String = lbDiv.InnerText
 
         ' Must match the ST1/ST2 test in Page_Load that hides the interview panel. For those steps
@@ -237,7 +235,7 @@ Public Class Interview
 
         ' The en-US culture keeps the timestamp in the Gregorian calendar and a fixed format,
         ' whatever the server culture is.
-        Dim strUpdate As String = Now.ToString("yyyy-MM-dd HH:mm:ss", New CultureInfo("en-US")).ToString
+        Dim strUpdate As String = Now.ToString("yyyy-MM-dd HH:mm:ss", New CultureInfo("en-US"))
         ' The examination row is also replaced per employee and year, so saving again overwrites
         ' rather than duplicates.
         db.DeleteExamination(empID, CInt(strYear))

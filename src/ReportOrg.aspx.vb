@@ -281,7 +281,6 @@ Public Class ReportOrg
                     Dim SelectStr As String = "subject_id = '" & subjectId & "'"
                     Dim rows As IEnumerable(Of DataRow) = dtSbTopRank.Select(SelectStr, "score DESC").AsEnumerable().Take(DDLTop.SelectedValue)
                     For Each row As DataRow In rows
-                        Dim item As Array = row.ItemArray
                         Dim tmpRow As DataRow = dtRptTarget.NewRow
                         tmpRow("step_id") = dtSbRank.Rows(i).Item("step_id").ToString
                         tmpRow("subject_name") = "[" & dtSbRank.Rows(i).Item("subject_id").ToString & "]" & dtSbRank.Rows(i).Item("subject_name").ToString

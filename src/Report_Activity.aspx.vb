@@ -72,14 +72,14 @@ Public Class ReportActivity
     <Obsolete>
     Protected Sub Gridview_RowCommand(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.GridViewCommandEventArgs)
         Dim div As String = DDLdiv.SelectedValue
-        Dim at As String = Convert.ToString(e.CommandArgument.ToString())
+        Dim at As String = e.CommandArgument.ToString()
         Dim str As String = "window.open('" + HttpUtility.JavaScriptStringEncode("http://intranet.example/RENTEVIA/rentevia/(2)%20Attachment/course/" + div + "/" + at + ".pdf") + "');"
         ScriptManager.RegisterStartupScript(Page, Me.GetType(), "OpenWindow", str, True)
     End Sub
     Protected Sub Gridview_RowCommand2(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.GridViewCommandEventArgs)
         Dim div As String = DDLdiv.SelectedValue
         Dim y As Integer = DDLYear.SelectedValue
-        Dim at As String = Convert.ToString(e.CommandArgument.ToString())
+        Dim at As String = e.CommandArgument.ToString()
         ' For div "A", y 2020 and argument "7" this gives ".../activity/A/2020_7", to which ".pdf"
         ' or "_Result.pdf" is added.
         Dim path As String = "http://intranet.example/RENTEVIA/rentevia/(2)%20Attachment/activity/" + div + "/" + CStr(y) + "_" + at
@@ -102,11 +102,11 @@ Public Class ReportActivity
         Dim u As String = DDLdiv.SelectedValue
         DDLdiv.SelectedValue = u
         Select Case hdfValue
-            Case "1".ToString
+            Case "1"
                 DivYear.Visible = False
                 DivActivity.Visible = False
                 DivCourse.Visible = True
-            Case "2".ToString
+            Case "2"
                 DivYear.Visible = True
                 DivActivity.Visible = True
                 DivCourse.Visible = False
