@@ -54,16 +54,17 @@ INSERT INTO employee (emp_ID, ID_Old, ID_COM, name_th, name_en, education, divis
     (N'E006', N'OLD006', N'C006', N'อรุณ ทองดี', N'Arun Thongdee', N'Bachelor', N'DIV1', N'Management', N'Office', N'G4', N'DEGM', N'Bachelor', '1998-05-01', N'e006@example.test', N'e006@example.test'),
     (N'E007', N'OLD007', N'C007', N'มานี มีสุข', N'Manee Meesuk', N'High school', N'DIV1', N'Production', N'Assembly', N'G1', N'OP', N'High school', '2024-02-01', N'e007@example.test', N''),
     (N'E008', N'OLD008', N'C008', N'ปรีชา สายดี', N'Preecha Saidee', N'High school', N'DIV1', N'Production', N'Assembly', N'G1', N'OP', N'High school', '2023-05-01', N'e008@example.test', N'e008@example.test'),
+    (N'E009', N'OLD009', N'C009', N'กิตติพงษ์ แสงทอง', N'Kittipong Saengthong', N'Diploma', N'DIV1', N'Production', N'Assembly', N'G1', N'OP', N'Diploma', '2016-08-01', N'e009@example.test', N'e009@example.test'),
     (N'E010', N'OLD010', N'C010', N'ชัยวัฒน์ ดีงาม', N'Chaiwat Deengam', N'Diploma', N'DIV2', N'Quality', N'Inspection', N'G2', N'OP', N'Diploma', '2018-07-01', N'e010@example.test', N'e010@example.test'),
     (N'E011', N'OLD011', N'C011', N'สุดา งามตา', N'Suda Ngamta', N'Bachelor', N'DIV2', N'Quality', N'Inspection', N'G2', N'GL', N'Bachelor', '2012-11-01', N'e011@example.test', N'e011@example.test'),
     (N'E012', N'OLD012', N'C012', N'กมล ใจเย็น', N'Kamol Jaiyen', N'Bachelor', N'DIV2', N'Quality', N'Inspection', N'G2', N'TM', N'Bachelor', '2009-08-01', N'e012@example.test', N'e012@example.test'),
     (N'E013', N'OLD013', N'C013', N'วีระ ใจกล้า', N'Weera Jaikla', N'Diploma', N'DIV2', N'Quality', N'Inspection', N'G2', N'UL', N'Diploma', '2016-02-01', NULL, NULL);
 INSERT INTO users (ID, emp_ID, permission) VALUES
     (N'E001', N'E001', 1), (N'E002', N'E002', 2), (N'E003', N'E003', 3), (N'E004', N'E004', 3), (N'E005', N'E005', 4), (N'E006', N'E006', 5),
-    (N'E007', N'E007', 1), (N'E008', N'E008', 1), (N'E010', N'E010', 1), (N'E011', N'E011', 2), (N'E012', N'E012', 3), (N'E013', N'E013', 2);
+    (N'E007', N'E007', 1), (N'E008', N'E008', 1), (N'E009', N'E009', 1), (N'E010', N'E010', 1), (N'E011', N'E011', 2), (N'E012', N'E012', 3), (N'E013', N'E013', 2);
 INSERT INTO emp_register (emp_ID, job_id, step_id, div_id) VALUES
     (N'E001', N'J01', N'ST3', N'DIV1'), (N'E002', N'J01', N'ST4', N'DIV1'), (N'E003', N'J02', N'ST5', N'DIV1'), (N'E004', N'J02', N'ST6', N'DIV1'),
-    (N'E005', N'J02', N'ST6', N'DIV1'), (N'E006', N'J02', N'ST6', N'DIV1'), (N'E007', N'J01', N'ST1', N'DIV1'), (N'E008', N'J01', N'ST1', N'DIV1'),
+    (N'E005', N'J02', N'ST6', N'DIV1'), (N'E006', N'J02', N'ST6', N'DIV1'), (N'E007', N'J01', N'ST1', N'DIV1'), (N'E008', N'J01', N'ST1', N'DIV1'), (N'E009', N'J01', N'ST3', N'DIV1'),
     (N'E010', N'J21', N'ST2', N'DIV2'), (N'E011', N'J21', N'ST4', N'DIV2'), (N'E012', N'J21', N'ST5', N'DIV2');
 
 -- Policies, targets and plans for the reports.

@@ -3,7 +3,7 @@ Imports System.Text.RegularExpressions
 Imports Xunit
 
 Public Class ApprovalTests
-    ''' <summary>Saves a self-assessment for the user through the Assessment page, as J5 does.</summary>
+    ''' <summary>Saves a self-assessment for the user through the Assessment page.</summary>
     Private Shared Sub SaveAssessment(user As String)
         Dim b As New Browser(user)
         b.Get("/Assessment")
@@ -42,12 +42,12 @@ Public Class ApprovalTests
     End Function
 
     <Fact>
-    Public Sub J7_J8_J9_RequestVerifyApproveWithMail()
+    Public Sub RequestVerifyApproveWithMail()
         SaveAssessment("E010")
         Dim year = Browser.FactoryYear()
         Dim b As New Browser("E010")
         b.Get("/Approve")
-        ' J8: the form shows the employee and the candidates for step 1 of ST2 (GL of group G2).
+        ' The form shows the employee and the candidates for step 1 of ST2 (GL of group G2).
         Assert.Equal("E010", b.Text("lbempid"))
         Assert.Equal("ST2", b.Text("lbStep"))
         Assert.Equal("Inspector", b.Text("lbJob"))
@@ -56,20 +56,20 @@ Public Class ApprovalTests
         ' The UL of the group has no mail address, so is no candidate.
         Assert.DoesNotContain("<td>Weera Jaikla</td>", b.Html)
         Assert.Contains("<td>Request</td>", b.Html)
-        ' J9: adding the same approver twice alerts.
+        ' Adding the same approver twice alerts.
         b.AsyncPostBack(Panel, "ctl00$MainContent$GVEmp", "Add$0")
         Assert.Equal("already exists!", Browser.Alert(b.AsyncPostBack(Panel, "ctl00$MainContent$GVEmp", "Add$0")))
         Dim sent = SendTo(b, 0)
         Assert.Contains("<td>Suda Ngamta</td><td>GL</td><td>Next</td>", Regex.Replace(sent, "<td[^>]*>", "<td>"))
         Assert.Contains("E010 ชัยวัฒน์ ดีงาม", MailsTo("e011@example.test").Last())
-        ' J2: the requester's tracker follows Step_next.
+        ' The requester's tracker follows Step_next.
         Dim status As New Browser("E010")
         status.Get("/AssessmentList")
         Assert.Contains("PnRequest"" style=""background-color:Green;", status.Html)
         Assert.Contains("PnVerify"" style=""background-color:Yellow;", status.Html)
         Assert.Contains("value=""View""", status.Html)
 
-        ' J7: the verifier sees the request in "my processing"; the requester does not.
+        ' The verifier sees the request in "my processing"; the requester does not.
         Assert.Contains("E010", MyProcessing("E011"))
         Assert.Contains("(2/3) Verify", MyProcessing("E011"))
         Assert.DoesNotContain("(2/3) Verify", MyProcessing("E012"))
@@ -87,7 +87,7 @@ Public Class ApprovalTests
         a.AsyncPostBack(Panel, "ctl00$MainContent$BtnSubmit", isButton:=True)
         a.AsyncPostBack(Panel, "ctl00$MainContent$BtnSend", isButton:=True)
 
-        ' J7: "All" lists the finished request in green.
+        ' "All" lists the finished request in green.
         Dim l As New Browser("E012")
         l.Get("/ApproveList")
         l.SetField("Scope", "rbAll")
@@ -99,7 +99,7 @@ Public Class ApprovalTests
     End Sub
 
     <Fact>
-    Public Sub J8_AShortFiveYearPlanShowsItsYears()
+    Public Sub AShortFiveYearPlanShowsItsYears()
         Dim b As New Browser("E003")
         b.Get("/Approve")
         Assert.Equal("2027", b.Text("lbYear2"))
@@ -107,7 +107,7 @@ Public Class ApprovalTests
     End Sub
 
     <Fact>
-    Public Sub J7_J9_RejectStaleViewFilterAndRecall()
+    Public Sub RejectStaleViewFilterAndRecall()
         SaveAssessment("E008")
         Dim year = Browser.FactoryYear()
         Dim r As New Browser("E008")
@@ -161,7 +161,7 @@ Public Class ApprovalTests
     End Sub
 
     <Fact>
-    Public Sub J7_Permission5HasNoAll()
+    Public Sub Permission5HasNoAll()
         Assert.DoesNotContain("rbAll", MyProcessing("E006"))
         Assert.Contains("rbAll", MyProcessing("E003"))
     End Sub

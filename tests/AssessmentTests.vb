@@ -11,7 +11,7 @@ Public Class AssessmentTests
     End Function
 
     <Fact>
-    Public Sub J2_StatusWithoutGradeShowsRedStampsAndWhiteTracker()
+    Public Sub StatusWithoutGradeShowsRedStampsAndWhiteTracker()
         Dim b As New Browser("E007")
         b.Get("/AssessmentList")
         Assert.Matches("LbUpdate1"" style=""color:Red;"">Not updated", b.Html)
@@ -23,7 +23,7 @@ Public Class AssessmentTests
     End Sub
 
     <Fact>
-    Public Sub J3_LoadShowsProfileQuestionsAndCriteria()
+    Public Sub LoadShowsProfileQuestionsAndCriteria()
         Dim b As New Browser("E001")
         b.Get("/Assessment")
         Assert.Equal("Somchai Jaidee", b.Text("lbname"))
@@ -37,15 +37,15 @@ Public Class AssessmentTests
         Assert.Matches("<td>Q3211 Fills in check sheets</td>", b.Html)
         Assert.Equal("Total = 0/4 : 0%(D) Main = 0/2 : 0%(D)", b.Text("TsCriGade"))
         Assert.Equal(CStr(Date.Now.Year), b.Field("Txt_Year1"))
-        ' J4: the search filters the grid.
+        ' The search filters the grid.
         b.SetField("TxtSearch", "S32")
         Assert.Contains("id=""lbFilter"">2/4<", b.AsyncPostBack("UpdatePanel4", "BtnSearch"))
-        ' J5: "send for approval" goes to the Approve page.
+        ' "Send for approval" goes to the Approve page.
         Assert.Contains("pageRedirect||http://127.0.0.1:8080/Approve|", b.AsyncPostBack("UpdatePanel7", "BtnSendApprove", isButton:=True))
     End Sub
 
     <Fact>
-    Public Sub J4_ChoosingMethodsRecomputesCountsAndGrade()
+    Public Sub ChoosingMethodsRecomputesCountsAndGrade()
         Dim b As New Browser("E007")
         b.Get("/Assessment")
         ' E007 is at ST1 with job J01, which has no main subject there.
@@ -66,7 +66,7 @@ Public Class AssessmentTests
     End Sub
 
     <Fact>
-    Public Sub J4_MainSubjectsBoundTheGrade()
+    Public Sub MainSubjectsBoundTheGrade()
         Dim b As New Browser("E001")
         b.Get("/Assessment")
         ' Both general questions (S32) done: 50% overall but 0% of the main subject.
@@ -88,7 +88,7 @@ Public Class AssessmentTests
     End Sub
 
     <Fact>
-    Public Sub J4_SpecialAbilitiesAlertOnDuplicateAndAddAndRemove()
+    Public Sub SpecialAbilitiesAlertOnDuplicateAndAddAndRemove()
         Dim b As New Browser("E007")
         b.Get("/Assessment")
         b.SetField("DDLSpecial", "SP1")
@@ -115,7 +115,7 @@ Public Class AssessmentTests
     End Sub
 
     <Fact>
-    Public Sub J5_SaveValidatesInOrder()
+    Public Sub SaveValidatesInOrder()
         Dim b As New Browser("E007")
         b.Get("/Assessment")
         b.SetField("DDLJob", "--Select--")
@@ -137,8 +137,8 @@ Public Class AssessmentTests
     End Sub
 
     <Fact>
-    Public Sub J5_SaveWritesEverythingAndASecondSaveUpdatesAndDeletes()
-        Dim b As New Browser("E001")
+    Public Sub SaveWritesEverythingAndASecondSaveUpdatesAndDeletes()
+        Dim b As New Browser("E009")
         b.Get("/Assessment")
         ChooseMethod(b, 0, "P1")
         ChooseMethod(b, 1, "P2")
@@ -186,7 +186,7 @@ Public Class AssessmentTests
         Assert.Equal("2", b.Text("lbTestOK"))
         Assert.Equal("", b.Field("GvEva$ctl04$DDLReason"))
 
-        ' J2: the status page now shows the assessment stamp.
+        ' The status page now shows the assessment stamp.
         b.Get("/AssessmentList")
         Assert.Matches("LbUpdate1"" style=""color:Black;"">" & Date.Now.ToString("yyyy-MM-dd"), b.Html)
     End Sub

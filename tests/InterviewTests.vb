@@ -6,7 +6,7 @@ Public Class InterviewTests
     End Function
 
     <Fact>
-    Public Sub J6_SaveValidatesAndReplacesScoresAndExamination()
+    Public Sub SaveValidatesAndReplacesScoresAndExamination()
         Dim b As New Browser("E001")
         b.Get("/Interview")
         Assert.Equal("ST3", b.Text("lbStep"))
@@ -45,13 +45,13 @@ Public Class InterviewTests
         b.Get("/Interview")
         Assert.Equal("7.5", b.Field("GvInterview$ctl02$txtScore"))
 
-        ' J2: the objective test stamp shows on the status page.
+        ' The objective test stamp shows on the status page.
         b.Get("/AssessmentList")
         Assert.Matches("LbUpdate2"" style=""color:Black;"">" & Date.Now.ToString("yyyy-MM-dd"), b.Html)
     End Sub
 
     <Fact>
-    Public Sub J6_InterviewIsHiddenAndNotRequiredAtST1()
+    Public Sub InterviewIsHiddenAndNotRequiredAtST1()
         Dim b As New Browser("E008")
         b.Get("/Interview")
         Assert.DoesNotContain("Num_InterTTL", b.Html)

@@ -19,7 +19,7 @@ Public Class ReportTests
     End Function
 
     <Fact>
-    Public Sub J10_J13_ReportsListTheDivisionsOfTheUsersPermission()
+    Public Sub ReportsListTheDivisionsOfTheUsersPermission()
         ' E001 (permission 1, DIV1) sees only DIV1, whatever the address says; E005 (permission 4) sees all.
         ' Each page with the link that shows its division list, if one is needed.
         For Each page In {"/Policy|LinkTarget", "/ReportOrg|", "/ReportEmp|LnkSearch", "/Report_Activity|"}.Select(Function(p) p.Split("|"c))
@@ -34,7 +34,7 @@ Public Class ReportTests
     End Sub
 
     <Fact>
-    Public Sub J10_PolicyReports()
+    Public Sub PolicyReports()
         Dim b As New Browser("E005")
         b.Get("/Policy")
         Dim html = Go(b)
@@ -55,7 +55,7 @@ Public Class ReportTests
     End Sub
 
     <Fact>
-    Public Sub J11_TargetReportByYearAndDepartment()
+    Public Sub TargetReportByYearAndDepartment()
         Dim b As New Browser("E005")
         b.Get("/ReportOrg")
         ' The latest year of each employee: E002 at A in 2025, not C as in 2024.
@@ -80,7 +80,7 @@ Public Class ReportTests
     End Sub
 
     <Fact>
-    Public Sub J11_UpgradeSubjectGradeRankingAndSpecialReports()
+    Public Sub UpgradeSubjectGradeRankingAndSpecialReports()
         Dim b As New Browser("E005")
         b.Get("/ReportOrg")
         b.AsyncPostBack(Panel, "ctl00$MainContent$lnkUpgrade")
@@ -110,7 +110,7 @@ Public Class ReportTests
     End Sub
 
     <Fact>
-    Public Sub J12_PersonalReports()
+    Public Sub PersonalReports()
         Dim b As New Browser("E005")
         b.Get("/ReportEmp")
         b.AsyncPostBack(Panel, "ctl00$MainContent$LnkSearch")
@@ -149,7 +149,7 @@ Public Class ReportTests
     End Sub
 
     <Fact>
-    Public Sub J13_CoursesActivitiesAndAttachments()
+    Public Sub CoursesActivitiesAndAttachments()
         Dim b As New Browser("E005")
         b.Get("/Report_Activity")
         Dim html = Go(b)

@@ -3,7 +3,7 @@ Imports Xunit
 
 Public Class SiteTests
     <Fact>
-    Public Sub J1_MasterPageShowsTheSignedInUser()
+    Public Sub MasterPageShowsTheSignedInUser()
         Dim b As New Browser("E001")
         Assert.Equal(HttpStatusCode.OK, b.Get("/Index"))
         Assert.Equal("E001", b.Text("LbID"))
@@ -19,7 +19,7 @@ Public Class SiteTests
     End Sub
 
     <Fact>
-    Public Sub J1_UnknownUserIsNotRegistered()
+    Public Sub UnknownUserIsNotRegistered()
         Dim b As New Browser("E999")
         b.Get("/Index.aspx")
         Assert.Equal("E999: user is not registered", b.Text("h4"))
@@ -31,7 +31,7 @@ Public Class SiteTests
     End Sub
 
     <Fact>
-    Public Sub J1_MenuMarksTheCurrentPage()
+    Public Sub MenuMarksTheCurrentPage()
         Dim b As New Browser("E001")
         b.Get("/AssessmentList")
         Assert.Matches("id=""[^""]*nav6""[^>]*class=""nav-link active""|class=""nav-link active""[^>]*id=""[^""]*nav6""", b.Html)
