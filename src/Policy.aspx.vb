@@ -137,7 +137,7 @@ Public Class Policy
     Private Sub LinkAnnual_Click(sender As Object, e As EventArgs) Handles LinkAnnual.Click
         Call FunctionChange("2", LinkAnnual)
     End Sub
-    Private Sub LinTarget_Click(sender As Object, e As EventArgs) Handles LinkTarget.Click
+    Private Sub LinkTarget_Click(sender As Object, e As EventArgs) Handles LinkTarget.Click
         Call FunctionChange("3", LinkTarget)
     End Sub
     Private Sub FunctionChange(hdfValue As String, lnk As LinkButton)
